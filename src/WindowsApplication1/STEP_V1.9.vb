@@ -356,6 +356,12 @@ Partial Public Class STEP_V1
         ComboBox4.Items.Clear()
         If Dataset1.Text <> "" Then
 
+            ' The split shares in sr17array are read below, so the tables are filled first.
+            If Called_Populate_SRArray = False Then
+                Call Populate_SRArray()
+            End If
+            Called_Populate_SRArray = True
+
             ' Open Connection to DB
             Dim dbCommand As OleDb.OleDbCommand
             Dim dbConnect As New OleDb.OleDbConnection
