@@ -12,7 +12,8 @@ Public Class DatasetTests
 
     Public Sub Dataset1ListsYearsAndAYearListsItsScenarios()
         Dim form = Inputs()
-        form.Dataset1.Text = MakeDataset("2012 Base", "2017 Core", "2022 Core")
+        Answer = MakeDataset("2012 Base", "2017 Core", "2022 Core")
+        form.Button1.PerformClick()
         Same("2012, 2017, 2022", Items(form.ComboBox1), "base years")
         Same("2012, 2017, 2022", Items(form.ComboBox2), "forecast years")
         Check(form.Dataset2.Enabled AndAlso form.Allow_Inter.Enabled, "Dataset 2 and interpolation enabled")

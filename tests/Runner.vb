@@ -3,6 +3,8 @@
 Module Runner
     Public Failures As New List(Of String)
     Public Messages As New List(Of String)
+    ' The file name that the next file dialog is answered with.
+    Public Answer As String
 
     <STAThread>
     Function Main(args As String()) As Integer
@@ -38,13 +40,20 @@ Module Runner
         Return If(failed = 0, 0, 1)
     End Function
 
-    ' A message box pumps messages while it waits, so this timer reads its text and closes it.
+    ' A message box or file dialog pumps messages while it waits, so this timer reads the box's
+    ' text and closes it, and answers a file dialog with Answer.
     Private Sub CloseMessageBoxes(sender As Object, e As EventArgs)
+        Const Hidden = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim field = f.GetType().GetField("msgbox_text", Hidden)
             If field IsNot Nothing Then
                 Messages.Add(field.GetValue(f))
                 f.DialogResult = DialogResult.OK
+            End If
+            Dim dialog = TryCast(f.GetType().GetField("owner", Hidden)?.GetValue(f), FileDialog)
+            If dialog IsNot Nothing AndAlso f.Visible Then
+                GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog).Text = Answer
+                GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Hidden).Invoke(dialog, {Nothing, EventArgs.Empty})
             End If
         Next
     End Sub

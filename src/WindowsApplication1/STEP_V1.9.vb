@@ -623,7 +623,7 @@ minimizeCT:
             countk_all = countk
 
             ct = 0
-            For val1 = 0 To counti
+            For val1 = 0 To counti - 1
                 ct2 = 0
                 Do
                     splitdata(aryPos2, ct, ct2) = newdata(val1, ct2)
@@ -883,7 +883,7 @@ minimizeCT:
             countk_all = countk
 
             ct = 0
-            For val1 = 0 To counti
+            For val1 = 0 To counti - 1
                 ct2 = 0
                 Do
                     ' The chunks are offset by First_Scen so Dataset 1's chunks in splitdata are
