@@ -2258,8 +2258,8 @@ Partial Public Class STEP_V1
         xlsht5.name = "Comparison Year"
 
         If Interpolate = True Then
-            xlsht5.Range("A2").Value = "Initial Year: " + Int_Year_2.Text
-            xlsht5.Range("A3").Value = "Initial Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
+            xlsht5.Range("A2").Value = "Comparison Year: " + Int_Year_2.Text
+            xlsht5.Range("A3").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
             xlsht5.Range("A2").Value = "Comparison Year: " + CStr(as1)
             xlsht5.Range("A3").Value = "Comparison Scenario: " + ComboBox4.Text
