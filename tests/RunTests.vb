@@ -139,6 +139,7 @@ Public Class RunTests
         Dim sheets = Run(form)
         Same(Households("Clackmannan", 2007), CDbl(Row(sheets, "Initial Year", "Clackmannan")(7)), "initial households")
         Same(Households("Clackmannan", 2030), CDbl(Row(sheets, "Comparison Year", "Clackmannan")(7)), "2030 households")
+        Same(TripEnds("Clackmannan", 2030, 36), CDbl(Row(sheets, "Comparison Year", "Clackmannan")(6)), "2030 population")
     End Sub
 
     Public Sub CarOwnershipSumsTheArea()

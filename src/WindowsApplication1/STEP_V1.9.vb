@@ -839,9 +839,7 @@ minimizeCT:
 
             Do
 
-                ' The block starts here stop at 90 and the loop ends at column 100, so Dataset 2
-                ' rows hold 101 columns where Dataset 1 rows hold 105.
-                If ct2 = 24 Or ct2 = 35 Or ct2 = 46 Or ct2 = 57 Or ct2 = 68 Or ct2 = 79 Or ct2 = 90 Then
+                If ct2 = 24 Or ct2 = 35 Or ct2 = 46 Or ct2 = 57 Or ct2 = 68 Or ct2 = 79 Or ct2 = 90 Or ct2 = 101 Then
                     step1 = step1 + 2
                     step2 = step2 + 11
                 End If
@@ -869,7 +867,7 @@ minimizeCT:
 
                 ct2 = ct2 + 1
 
-            Loop Until ct2 > 100
+            Loop Until ct2 > 104
 
             Dim aryPos2 As Integer
             Dim val1 As Integer
@@ -890,7 +888,7 @@ minimizeCT:
                     ' not overwritten.
                     splitdata(aryPos2 + First_Scen, ct, ct2) = newdata(val1, ct2)
                     ct2 = ct2 + 1
-                Loop Until ct2 > 100
+                Loop Until ct2 > 104
 
                 ct = ct + 1
 
