@@ -177,6 +177,20 @@ Public Class RunTests
         Same(TripEnds("Clackmannan", 2017, 2), CDbl(Row(sheets, "Comparison Year", "Clackmannan")(12)), "HBS PT productions")
     End Sub
 
+    Public Sub TripEndsByCarAvailabilityCompareWithTheSecondDataset()
+        Dim form = Ready("TEnd_Car", "Clackmannan", "2007 Base", "2017 Core")
+        form.TabControl1.SelectedTab = form.TabPage2
+        Answer = MakeDataset("2030 High")
+        form.Button4.PerformClick()
+        form.ComboBox2.SelectedItem = 2030.0
+        form.ComboBox4.SelectedItem = "2030 High"
+        form.TabControl1.SelectedTab = form.TabPage6
+        Dim sheets = Run(form)
+        Dim initial = Row(sheets, "Initial Year", "Clackmannan")
+        Dim comparison = Row(sheets, "Comparison Year", "Clackmannan")
+        Check(Enumerable.Range(2, initial.Length - 2).All(Function(c) CDbl(comparison(c)) > CDbl(initial(c))), "2030 above 2007: " & String.Join(" ", comparison.Take(10)))
+    End Sub
+
     Public Sub TripEndsByCarAvailabilityWriteTheArea()
         Dim form = Ready("TEnd_Car", "Clackmannan", "2007 Base", "2017 Core")
         Dim sheets = Run(form)

@@ -53,6 +53,7 @@ Partial Public Class STEP_V1
         For l = 0 To code - 1
             If Combo = 1 And ComboBox3.Text = scenario(l, 0) Then forecastscenario = scenario(l, 1)
             If Combo = 2 And ComboBox4.Text = scenario(l, 0) Then forecastscenario = scenario(l, 1)
+            If Combo = 2 And Datasets = 2 And ComboBox4.Text = scenario2(l, 0) Then forecastscenario = scenario2(l, 1)
             If Combo = 3 And Int_Year_1_L.Text = scenario(l, 0) Then forecastscenario = scenario(l, 1)
             If Combo = 4 And Int_Year_1_U.Text = scenario(l, 0) Then forecastscenario = scenario(l, 1)
             If Combo = 5 And Int_Year_2_L.Text = scenario(l, 0) Then forecastscenario = scenario(l, 1)
