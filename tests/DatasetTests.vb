@@ -73,4 +73,28 @@ Public Class DatasetTests
         Check(form.Year_Selection_Panel.Visible AndAlso Not form.Interpolation_Panel.Visible AndAlso form.ComboBox1.Enabled, "year panel back")
         Same(0, form.Int_Year_1.Items.Count + form.Int_Year_1_L.Items.Count, "interpolation lists emptied")
     End Sub
+    ' The split tables are read at the first load; a missing or short one stops the load.
+    Public Sub MissingOrShortSplitTableStopsTheLoad()
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "STEP split tables")
+        For Each name In {"Help", "Planning Data"}
+            FileIO.FileSystem.CopyDirectory(name, IO.Path.Combine(folder, name), True)
+        Next
+        Dim tables = IO.Path.Combine(folder, "Planning Data")
+        IO.File.Delete(IO.Path.Combine(tables, "sr18array.csv"))
+        IO.File.WriteAllLines(IO.Path.Combine(tables, "FHSfactor.csv"), IO.File.ReadLines("Planning Data/FHSfactor.csv").Take(287))
+        For Each broken In {"sr18array.csv", "FHSfactor.csv"}
+            Dim here = CurDir()
+            ChDir(folder)
+            Dim form = Inputs()
+            ChDir(here)
+            Answer = MakeDataset("2012 Base")
+            Try
+                form.Button1.PerformClick()
+                Failures.Add(broken & ": the load went on")
+            Catch ex As Exception
+            End Try
+            Same("", Items(form.ComboBox1), broken & ": no years listed")
+            IO.File.Copy("Planning Data/sr18array.csv", IO.Path.Combine(tables, "sr18array.csv"), True)
+        Next
+    End Sub
 End Class
