@@ -21,6 +21,16 @@ Public Class RunTests
         Return form
     End Function
 
+    ' Loads the named scenario as Dataset 2 through its Browse button and picks it to compare with.
+    Private Sub CompareWith(form As STEP_V1, name As String)
+        form.TabControl1.SelectedTab = form.TabPage2
+        Answer = MakeDataset(name)
+        form.Button4.PerformClick()
+        form.ComboBox2.SelectedItem = Val(name)
+        form.ComboBox4.SelectedItem = name
+        form.TabControl1.SelectedTab = form.TabPage6
+    End Sub
+
     ' Runs and reads the workbook back: each sheet's rows, cells split at tabs.
     Private Function Run(form As STEP_V1) As Dictionary(Of String, List(Of String()))
         Messages.Clear()
@@ -130,12 +140,7 @@ Public Class RunTests
 
     Public Sub PlanningDataComparesWithTheSecondDataset()
         Dim form = Ready("Planning", "Clackmannan", "2007 Base", "2017 Core")
-        form.TabControl1.SelectedTab = form.TabPage2
-        Answer = MakeDataset("2030 High")
-        form.Button4.PerformClick()
-        form.ComboBox2.SelectedItem = 2030.0
-        form.ComboBox4.SelectedItem = "2030 High"
-        form.TabControl1.SelectedTab = form.TabPage6
+        CompareWith(form, "2030 High")
         Dim sheets = Run(form)
         Same(Households("Clackmannan", 2007), CDbl(Row(sheets, "Initial Year", "Clackmannan")(7)), "initial households")
         Same(Households("Clackmannan", 2030), CDbl(Row(sheets, "Comparison Year", "Clackmannan")(7)), "2030 households")
@@ -179,12 +184,7 @@ Public Class RunTests
 
     Public Sub TripEndsByCarAvailabilityCompareWithTheSecondDataset()
         Dim form = Ready("TEnd_Car", "Clackmannan", "2007 Base", "2017 Core")
-        form.TabControl1.SelectedTab = form.TabPage2
-        Answer = MakeDataset("2030 High")
-        form.Button4.PerformClick()
-        form.ComboBox2.SelectedItem = 2030.0
-        form.ComboBox4.SelectedItem = "2030 High"
-        form.TabControl1.SelectedTab = form.TabPage6
+        CompareWith(form, "2030 High")
         Dim sheets = Run(form)
         Dim initial = Row(sheets, "Initial Year", "Clackmannan")
         Dim comparison = Row(sheets, "Comparison Year", "Clackmannan")
