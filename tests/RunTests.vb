@@ -151,6 +151,7 @@ Public Class RunTests
         Dim form = Ready("CAROWN", "Clackmannan", "2007 Base", "2017 Core")
         Dim sheets = Run(form)
         Same("Your selections have been created.", String.Join("|", Messages), "message")
+        Same("Initial Year: 2007", sheets.First(Function(s) s.Key.StartsWith("Initial Year")).Value(1)(0), "A2")
         ' A car ownership cell sums one group of nine person counts.
         Same(9 * Households("Clackmannan", 2007), CDbl(Row(sheets, "Initial Year", "Clackmannan")(2)), "initial one adult no car")
         Same(9 * Households("Clackmannan", 2017), CDbl(Row(sheets, "Comparison Year", "Clackmannan")(2)), "comparison one adult no car")

@@ -915,12 +915,12 @@ Jump:
         oSheet3.Columns.Numberformat = "#,##0"
         If Interpolate Then
 
-            oSheet3.Range("A1").Value = "Initial Year: " & Int_Year_1.Text
-            oSheet3.Range("A2").Value = "Initial Scenario: Interpolated from " & Int_Year_1_L.Text & " & " & Int_Year_1_U.Text
+            oSheet3.Range("A2").Value = "Initial Year: " & Int_Year_1.Text
+            oSheet3.Range("A3").Value = "Initial Scenario: Interpolated from " & Int_Year_1_L.Text & " & " & Int_Year_1_U.Text
 
         Else
-            oSheet3.Range("A1").Value = "Initial Year: " & Year1
-            oSheet3.Range("A2").Value = "Initial Scenario: " & ComboBox3.Text
+            oSheet3.Range("A2").Value = "Initial Year: " & Year1
+            oSheet3.Range("A3").Value = "Initial Scenario: " & ComboBox3.Text
 
         End If
 
@@ -996,12 +996,12 @@ Jump:
 
         If Interpolate Then
 
-            oSheet1.Range("A1").Value = "Comparison Year: " & Int_Year_2.Text
-            oSheet1.Range("A2").Value = "Comparison Scenario: Interpolated from " & Int_Year_2_L.Text & " & " & Int_Year_2_U.Text
+            oSheet1.Range("A2").Value = "Comparison Year: " & Int_Year_2.Text
+            oSheet1.Range("A3").Value = "Comparison Scenario: Interpolated from " & Int_Year_2_L.Text & " & " & Int_Year_2_U.Text
 
         Else
-            oSheet1.Range("A1").Value = "Comparison Year: " & Year2
-            oSheet1.Range("A2").Value = "Comparison Scenario: " & ComboBox4.Text
+            oSheet1.Range("A2").Value = "Comparison Year: " & Year2
+            oSheet1.Range("A3").Value = "Comparison Scenario: " & ComboBox4.Text
         End If
 
         oSheet1.Range("a7").Value = "Selection"
@@ -1228,8 +1228,7 @@ Jump:
         oSheet2.Range("M7").Value = "2+ Cars"
 
 
-        ' This replaces A1 on all four sheets, including the year line written earlier on the
-        ' initial and comparison sheets.
+        ' This writes A1 on all four sheets.
         If Datasets = 2 Then
             oSheet3.Range("A1").Value = _
                 "Created using STEP Version ( " & STEP_Version & ") and a combination of " & Dataset1.Text & " and " & Dataset2.Text
