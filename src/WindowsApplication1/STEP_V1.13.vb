@@ -452,17 +452,17 @@ Partial Public Class STEP_V1
             Next
 
             'non HO tripends
-            KK = 0
             For PURP = 0 To 7
                 For H = 0 To 711
+                    KK = 0
                     For CC = 0 To 287
                         If CC = (KK + 1) * 36 Then
                             KK = KK + 1
                         End If
                         ' Division by a zero purpose total gives Infinity or NaN here rather than
                         ' an exception.
-                        NonHO_Year1(H, CC) = Year_1_Adj_Norm(H, PURP) * (sum_base(0, CC) / temp_sum_base(KK, 0))
-                        NonHO_Year2(H, CC) = Year_2_Adj_Norm(H, PURP) * (sum_Year2(0, CC) / temp_sum_Year2(KK, 0))
+                        NonHO_Year1(H, CC) = Year_1_Adj_Norm(H, KK) * (sum_base(0, CC) / temp_sum_base(KK, 0))
+                        NonHO_Year2(H, CC) = Year_2_Adj_Norm(H, KK) * (sum_Year2(0, CC) / temp_sum_Year2(KK, 0))
                     Next
                 Next
             Next
