@@ -75,10 +75,7 @@ Public Class DatasetTests
     End Sub
     ' The split tables are read at the first load; a missing or short one stops the load.
     Public Sub MissingOrShortSplitTableStopsTheLoad()
-        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "STEP split tables")
-        For Each name In {"Help", "Planning Data"}
-            FileIO.FileSystem.CopyDirectory(name, IO.Path.Combine(folder, name), True)
-        Next
+        Dim folder = WorkingFolder("STEP split tables")
         Dim tables = IO.Path.Combine(folder, "Planning Data")
         IO.File.Delete(IO.Path.Combine(tables, "sr18array.csv"))
         IO.File.WriteAllLines(IO.Path.Combine(tables, "FHSfactor.csv"), IO.File.ReadLines("Planning Data/FHSfactor.csv").Take(287))

@@ -25,6 +25,16 @@ Module Datasets
         Return file
     End Function
 
+    ' A copy of the working folder's Help and Planning Data in the temp folder, so that a test can
+    ' change the split tables. A form made while it is the current folder reads from it.
+    Function WorkingFolder(name As String) As String
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        For Each part In {"Help", "Planning Data"}
+            FileIO.FileSystem.CopyDirectory(part, IO.Path.Combine(folder, part), True)
+        Next
+        Return folder
+    End Function
+
     ' The values go in as parameters, in column order (c0, c1 and so on).
     Private Sub Table(db As SqliteConnection, name As String, rows As IEnumerable(Of Object()))
         Dim columns = Enumerable.Range(0, rows.First().Length).Select(Function(c) "c" & c).ToArray()

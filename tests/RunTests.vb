@@ -203,4 +203,20 @@ Public Class RunTests
         Next
     End Sub
 
+    ' With split shares only on group 0's widened column 7, which takes the rest of column 5 after
+    ' sr17array(0, 0), productions grow with that column in every zone, as attractions do.
+    Public Sub TripEndsByCarAvailabilityGrowByTheSplitTables()
+        Dim tables = IO.Path.Combine(WorkingFolder("STEP split shares"), "Planning Data")
+        IO.File.WriteAllLines(IO.Path.Combine(tables, "sr17array.csv"), {"0,0", "0,0"})
+        IO.File.WriteAllLines(IO.Path.Combine(tables, "SRARRAY.csv"), Enumerable.Range(0, 288).Select(
+            Function(r) String.Join(",", Enumerable.Range(0, 11).Select(Function(y) If(r Mod 8 = 0 AndAlso y = 7, 1, 0)))))
+        Dim here = CurDir()
+        ChDir(IO.Path.GetDirectoryName(tables))
+        Dim form = Ready("TEnd_Car", "Clackmannan", "2007 Base", "2017 Core")
+        ChDir(here)
+        Dim sheets = Run(form)
+        Dim titles = sheets.First(Function(s) s.Key.StartsWith("Growth Factor")).Value(7)
+        Dim area = Row(sheets, "Growth Factor", "Clackmannan")
+        Check(Enumerable.Range(2, area.Length - 2).Any(Function(c) titles(c) = "Productions" AndAlso CDbl(area(c)) > 2), "productions grow: " & String.Join(" ", area.Take(12)))
+    End Sub
 End Class

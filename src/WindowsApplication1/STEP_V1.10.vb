@@ -182,10 +182,10 @@ Partial Public Class STEP_V1
         Next
 
         ' Widens each forecast group of 9 columns to 11 columns, across 8 groups. Positions 0-2
-        ' copy columns 0-2. Positions 5, 6, 9 and 10 copy columns 3, 4, 7 and 8. Position 3 is
-        ' column 5 times sr17array(0, 0). Positions 4 and 7 are both column 6 times sr17array(0,
-        ' 1), and position 8 is column 6 times the rest, 1 - sr17array(0, 1). The base-year copy
-        ' is built the same way, so both sides keep matching columns.
+        ' copy columns 0-2. Positions 5, 6, 9 and 10 copy columns 3, 4, 7 and 8. Positions 3 and 7
+        ' split column 5 by sr17array(0, 0) and the rest, 1 - sr17array(0, 0), and positions 4
+        ' and 8 split column 6 by sr17array(0, 1) and 1 - sr17array(0, 1), as the dataset load
+        ' does. The base-year copy is built the same way, so both sides keep matching columns.
         For y = 0 To 10
             For x = 0 To 711
                 For g = 0 To 7
@@ -206,8 +206,8 @@ Partial Public Class STEP_V1
                         Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 6) * sr17array(0, 1)
                     End If
                     If y = 7 Then
-                        Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 6) * sr17array(0, 1)
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 6) * sr17array(0, 1)
+                        Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 5) * (1 - sr17array(0, 0))
+                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 5) * (1 - sr17array(0, 0))
                     End If
                     If y = 8 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 6) * (1 - sr17array(0, 1))
@@ -318,18 +318,14 @@ Partial Public Class STEP_V1
         ' allocated on every call.
         Dim Avgmfsarrays(36, 1000, 100) As Double 'year 2
         Dim avgandmfsquery(36, 1000, 100) As Double 'year 1
-        Dim i As Integer = 0
-        ' i rises once per zone and wraps at 8. Because 712 zones divide evenly by 8, i is back at
-        ' 0 each time x restarts, so SRARRAY's second index always equals x Mod 8. Each of the 36
-        ' sets scales the same expanded columns.
+        ' Each of the 36 sets scales the expanded columns of each group t by that group's row of
+        ' SRARRAY.
         For s = 1 To 36
             For y = 0 To 10
                 For t = 0 To 7
                     For x = 0 To 711
-                        Avgmfsarrays(s, x, y + t * 11) = Attrcopy(x, y + t * 11) * SRARRAY(s, i, y)
-                        avgandmfsquery(s, x, y + t * 11) = Attrnextprodcopy(x, y + t * 11) * SRARRAY(s, i, y)
-                        i = i + 1
-                        If i = 8 Then i = 0
+                        Avgmfsarrays(s, x, y + t * 11) = Attrcopy(x, y + t * 11) * SRARRAY(s, t, y)
+                        avgandmfsquery(s, x, y + t * 11) = Attrnextprodcopy(x, y + t * 11) * SRARRAY(s, t, y)
                     Next
                 Next
             Next
