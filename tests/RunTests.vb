@@ -103,6 +103,9 @@ Public Class RunTests
         Messages.Clear()
         loaded.Load_Param.PerformClick()
         Same("This selection file is invalid.  Please select a valid file", String.Join("|", Messages), "invalid file")
+        Messages.Clear()
+        form.SaveParam_Loc.Text = IO.Path.Combine(IO.Path.GetTempPath(), "no such folder", "STEP selection.PRM")
+        Same("Problem with file or directory name", String.Join("|", Messages), "unwritable path")
     End Sub
 
     ' The row of the named area on the sheet whose name starts with the given words.

@@ -472,12 +472,9 @@ Partial Public Class STEP_V1
             'Write to txt file
             My.Computer.FileSystem.DirectoryExists(SaveParam_Loc.Text)
 
-        Catch ex As Exception
-            MsgBox("Problem with file or directory name")
-        Finally
             Dim file As System.IO.StreamWriter
-            ' False means an existing file is overwritten, not appended to. This runs in the
-            ' Finally block, so it is reached even after the message above.
+            ' False means an existing file is overwritten, not appended to. A path that cannot be
+            ' written goes to the message below.
             file = My.Computer.FileSystem.OpenTextFileWriter(SaveParam_Loc.Text, False)
 
             ' The header takes the place of slot 0. It is the text the load checks before
@@ -491,6 +488,8 @@ Partial Public Class STEP_V1
             Loop Until Loop1 > 999
 
             file.Close()
+        Catch ex As Exception
+            MsgBox("Problem with file or directory name")
         End Try
     End Sub
 
