@@ -17,6 +17,7 @@ Public Class DatasetTests
         Same("2012, 2017, 2022", Items(form.ComboBox1), "base years")
         Same("2012, 2017, 2022", Items(form.ComboBox2), "forecast years")
         Check(form.Dataset2.Enabled AndAlso form.Allow_Inter.Enabled, "Dataset 2 and interpolation enabled")
+        Check(Not OpenFiles().Contains(form.Dataset1.Text), "Dataset 1 closed")
         form.ComboBox1.SelectedIndex = 1
         Same("2017 Core", Items(form.ComboBox3), "base scenarios")
         form.ComboBox2.SelectedIndex = 2
@@ -29,6 +30,7 @@ Public Class DatasetTests
         form.Dataset2.Text = MakeDataset("2030 High", "2035 High")
         Same("2012, 2017", Items(form.ComboBox1), "base years")
         Same("2030, 2035", Items(form.ComboBox2), "forecast years")
+        Check(Not OpenFiles().Contains(form.Dataset2.Text), "Dataset 2 closed")
         form.ComboBox2.SelectedIndex = 1
         Same("2035 High", Items(form.ComboBox4), "forecast scenarios")
     End Sub

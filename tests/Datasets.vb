@@ -35,17 +35,25 @@ Module Datasets
         Return folder
     End Function
 
+    ' The paths of the files this process holds open.
+    Function OpenFiles() As String
+        Return String.Join(vbLf, IO.Directory.GetFiles("/proc/self/fd").Select(Function(fd) New Mono.Unix.UnixSymbolicLinkInfo(fd).ContentsPath))
+    End Function
+
     ' The values go in as parameters, in column order (c0, c1 and so on).
     Private Sub Table(db As SqliteConnection, name As String, rows As IEnumerable(Of Object()))
         Dim columns = Enumerable.Range(0, rows.First().Length).Select(Function(c) "c" & c).ToArray()
-        Call New SqliteCommand("Create Table [" & name & "] (" & String.Join(", ", columns) & ");", db).ExecuteNonQuery()
-        Dim insert As New SqliteCommand("Insert Into [" & name & "] Values (" & String.Join(", ", columns.Select(Function(c) "?")) & ");", db)
-        insert.Parameters.AddRange(columns.Select(Function(c) New SqliteParameter()).ToArray())
-        For Each row In rows
-            For c = 0 To row.Length - 1
-                insert.Parameters(c).Value = row(c)
+        Using create As New SqliteCommand("Create Table [" & name & "] (" & String.Join(", ", columns) & ");", db)
+            create.ExecuteNonQuery()
+        End Using
+        Using insert As New SqliteCommand("Insert Into [" & name & "] Values (" & String.Join(", ", columns.Select(Function(c) "?")) & ");", db)
+            insert.Parameters.AddRange(columns.Select(Function(c) New SqliteParameter()).ToArray())
+            For Each row In rows
+                For c = 0 To row.Length - 1
+                    insert.Parameters(c).Value = row(c)
+                Next
+                insert.ExecuteNonQuery()
             Next
-            insert.ExecuteNonQuery()
-        Next
+        End Using
     End Sub
 End Module

@@ -554,6 +554,7 @@ minimizeCT:
             End If
 
             DBReader.Close()
+            dbConnect.Close()
 
             ' Each row's columns are remapped from data into newdata. Columns 0 to 12 are copied
             ' as read. After that, each block of 9 input columns becomes a block of 11 output
@@ -830,6 +831,7 @@ minimizeCT:
             End If
 
             DBReader.Close()
+            dbConnect.Close()
 
             Dim step1, step2 As Integer
 

@@ -29,7 +29,13 @@ Namespace OleDb
             Database.Open()
             ' SQLite reads the file only on the first query, so a file that is not a database
             ' fails here, as a damaged one does in Jet.
-            Call New SqliteCommand("Select Count(*) From sqlite_master;", Database).ExecuteScalar()
+            Using check As New SqliteCommand("Select Count(*) From sqlite_master;", Database)
+                check.ExecuteScalar()
+            End Using
+        End Sub
+
+        Public Sub Close()
+            Database.Close()
         End Sub
     End Class
 
@@ -43,14 +49,17 @@ Namespace OleDb
         End Sub
 
         Public Function ExecuteReader() As OleDbDataReader
-            Return New OleDbDataReader(New SqliteCommand(sql, connection.Database).ExecuteReader())
+            Dim command As New SqliteCommand(sql, connection.Database)
+            Return New OleDbDataReader(command, command.ExecuteReader())
         End Function
     End Class
 
     Public Class OleDbDataReader
+        Private ReadOnly command As SqliteCommand
         Private ReadOnly rows As SqliteDataReader
 
-        Friend Sub New(rows As SqliteDataReader)
+        Friend Sub New(command As SqliteCommand, rows As SqliteDataReader)
+            Me.command = command
             Me.rows = rows
         End Sub
 
@@ -80,6 +89,7 @@ Namespace OleDb
 
         Public Sub Close()
             rows.Close()
+            command.Dispose()
         End Sub
     End Class
 
