@@ -196,7 +196,13 @@ Partial Public Class STEP_V1
                 Else
                     MsgBox("Invalid output directory")
                 End If
-                XLApp.displayalerts = True
+                ' XLApp is Nothing when Excel could not be started. Otherwise the hidden instance
+                ' is quit here, as on the success path.
+                If XLApp IsNot Nothing Then
+                    XLApp.displayalerts = True
+                    XLApp.Quit()
+                    NAR(XLApp)
+                End If
 
 
             Finally
