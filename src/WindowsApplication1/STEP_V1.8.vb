@@ -575,6 +575,10 @@ Partial Public Class STEP_V1
                         End If
 
 
+                        OSR.Close()
+                        RTPSR.Close()
+                        SDPAR.Close()
+
                         ' The routine is called once for each checked area type, so with two types
                         ' checked the table is produced twice.
                         If CAROWN.Checked = True Then
