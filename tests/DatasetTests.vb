@@ -12,27 +12,27 @@ Public Class DatasetTests
 
     Public Sub Dataset1ListsYearsAndAYearListsItsScenarios()
         Dim form = Inputs()
-        Answer = MakeDataset("2012 Base", "2017 Core", "2022 Core")
+        Answer = MakeDataset("2012 Base", "2017 Core", "2022 Core", "2022 High")
         form.Button1.PerformClick()
         Same("2012, 2017, 2022", Items(form.ComboBox1), "base years")
         Same("2012, 2017, 2022", Items(form.ComboBox2), "forecast years")
         Check(form.Dataset2.Enabled AndAlso form.Allow_Inter.Enabled, "Dataset 2 and interpolation enabled")
         Check(Not OpenFiles().Contains(form.Dataset1.Text), "Dataset 1 closed")
-        form.ComboBox1.SelectedIndex = 1
-        Same("2017 Core", Items(form.ComboBox3), "base scenarios")
+        form.ComboBox1.SelectedIndex = 2
+        Same("2022 Core, 2022 High", Items(form.ComboBox3), "base scenarios")
         form.ComboBox2.SelectedIndex = 2
-        Same("2022 Core", Items(form.ComboBox4), "forecast scenarios")
+        Same("2022 Core, 2022 High", Items(form.ComboBox4), "forecast scenarios")
     End Sub
 
     Public Sub Dataset2ListsItsYearsAndScenarios()
         Dim form = Inputs()
         form.Dataset1.Text = MakeDataset("2012 Base", "2017 Core")
-        form.Dataset2.Text = MakeDataset("2030 High", "2035 High")
+        form.Dataset2.Text = MakeDataset("2030 High", "2035 High", "2035 Low")
         Same("2012, 2017", Items(form.ComboBox1), "base years")
         Same("2030, 2035", Items(form.ComboBox2), "forecast years")
         Check(Not OpenFiles().Contains(form.Dataset2.Text), "Dataset 2 closed")
         form.ComboBox2.SelectedIndex = 1
-        Same("2035 High", Items(form.ComboBox4), "forecast scenarios")
+        Same("2035 High, 2035 Low", Items(form.ComboBox4), "forecast scenarios")
     End Sub
 
     Public Sub MissingDatasetsAreReported()
@@ -62,10 +62,10 @@ Public Class DatasetTests
 
     Public Sub InterpolationPicksNearestScenariosAroundTheYear()
         Dim form = Inputs()
-        form.Dataset1.Text = MakeDataset("2012 Base", "2017 Core", "2027 Core")
+        form.Dataset1.Text = MakeDataset("2012 Base", "2017 Core", "2017 High", "2027 Core")
         form.Allow_Inter.PerformClick()
         Check(form.Interpolation_Panel.Visible AndAlso Not form.Year_Selection_Panel.Visible AndAlso Not form.ComboBox1.Enabled, "interpolation panel")
-        Same("2012 Base, 2017 Core, 2027 Core", Items(form.Int_Year_1_U), "scenarios")
+        Same("2012 Base, 2017 Core, 2017 High, 2027 Core", Items(form.Int_Year_1_U), "scenarios")
         Same(String.Join(", ", Enumerable.Range(2012, 16)), Items(form.Int_Year_2), "years")
         form.Int_Year_1.SelectedItem = 2020
         Same("2017 Core to 2027 Core", form.Int_Year_1_L.Text & " to " & form.Int_Year_1_U.Text, "2020")

@@ -272,7 +272,7 @@ Partial Class STEP_V1
     Sub Allow_Inteprolation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Allow_Inter.Click 'SECOND BUTTON ON INTERACTIN WIDTH 
         Dim i, j As Integer
         ' Items are appended to the lists; they are emptied only by Dis_Inter or Clear_Datasets.
-        For i = 0 To code1 - 1 'Listing the scenario names in the comboboxes
+        For i = 0 To First_Scen - 1 'Listing the scenario names in the comboboxes
             Int_Year_1_L.Items.Add(scenario(i, 0))
             Int_Year_1_U.Items.Add(scenario(i, 0))
             Int_Year_2_L.Items.Add(scenario(i, 0))
@@ -340,10 +340,10 @@ Partial Class STEP_V1
             ' as upper. Choosing 2020 itself gives 2010 and 2030, since an equal year matches
             ' neither test.
             MaxAS_Year = 99999
-            ' With no second dataset, only the first code1 scenario rows are searched; otherwise
-            ' rows 0 to code2 - 1 are searched.
+            ' With no second dataset, Dataset 1's scenario rows (one per chunk, First_Scen) are
+            ' searched; otherwise rows 0 to code2 - 1 are searched.
             If Dataset2.Text = "" Then
-                imin2 = code1 - 1
+                imin2 = First_Scen - 1
             Else
                 imin2 = code2 - 1
             End If
@@ -383,7 +383,7 @@ Partial Class STEP_V1
             ' and Int_Year_2_U.
             MaxAS_Year = 99999
             If Dataset2.Text = "" Then
-                imin2 = code1 - 1
+                imin2 = First_Scen - 1
             Else
                 imin2 = code2 - 1
             End If

@@ -294,7 +294,7 @@ Partial Public Class STEP_V1
         ComboBox3.Items.Clear()
         Dim ct3 As Integer
 
-        For ct3 = 0 To code1 - 1
+        For ct3 = 0 To code - 1
             ' scenario(ct3, 2) was stored from a Double, and the combo items are the same Doubles,
             ' so both sides go through the same number-to-text conversion and compare equal.
             If scenario(ct3, 2) = ComboBox1.Text Then
@@ -314,13 +314,13 @@ Partial Public Class STEP_V1
         ' Once Dataset 2 is loaded, ComboBox2 lists its scenarios from scenario2. Otherwise it
         ' falls back to Dataset 1's list.
         If Dataset2.Text = "" Then
-            For ct2 = 0 To code1 - 1
+            For ct2 = 0 To code - 1
                 If scenario(ct2, 2) = ComboBox2.Text Then
                     ComboBox4.Items.Add(scenario(ct2, 0))
                 End If
             Next
         Else
-            For ct4 = 0 To code2 - 1
+            For ct4 = 0 To code - 1
                 If scenario2(ct4, 2) = ComboBox2.Text Then
                     ComboBox4.Items.Add(scenario2(ct4, 0))
                 End If
