@@ -1278,7 +1278,7 @@ Jump:
         ' With alerts off, SaveAs overwrites an existing file at Savefile.Text without prompting.
         ' Alerts are turned back on after the save.
         oExcel.displayalerts = False
-        If Val(Application.ProductVersion) < 12 Then
+        If Val(oExcel.Version) < 12 Then
             ' -4143 is the xlWorkbookNormal format and 56 is xlExcel8, the Excel 97-2003 .xls
             ' format.
             oBook.SaveAs(Filename:=Savefile.Text, FileFormat:=-4143)

@@ -45,10 +45,10 @@ Partial Public Class STEP_V1
         saveFileDialog1.Title = "Select a File"
         saveFileDialog1.Filter = "Parameter files (*.PRM)|*.PRM|(*.*)|*.*"
         If saveFileDialog1.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
-            If saveFileDialog1.FileName.EndsWith(".PRM") Then
+            If saveFileDialog1.FileName.ToUpper.EndsWith(".PRM") Then
                 SaveParam_Loc.Text = saveFileDialog1.FileName
             Else
-                ' Any name not ending in upper-case .PRM gets .PRM appended. For example, run
+                ' Any name not ending in .PRM, in any case, gets .PRM appended. For example, run
                 ' becomes run.PRM.
                 SaveParam_Loc.Text = saveFileDialog1.FileName + ".PRM"
             End If

@@ -101,7 +101,7 @@ Partial Class STEP_V1
         LeftOffspace = (Dimensions(100, 1) / 491) * 402
         If LeftOffspace > iWidth - 200 Then
             LeftOffspace = iWidth - 200
-            Height = iWidth / 402 * 491
+            Height = LeftOffspace / 402 * 491
         End If
         ' Centres the images in the space right of the 200-pixel tree view. With iWidth 1000 and
         ' width 573, x = 200 + 227 / 2 = 313.5, stored as 314 in the Integer.
@@ -181,6 +181,7 @@ Partial Class STEP_V1
         If Tab >= 0 Then 'within scope of the Tab Controls on GUI
             grfx.FillRectangle(Brushes.Red, Rect1)
         End If
+        grfx.Dispose()
     End Sub
     ''' <summary>
     ''' Returns the TabIndex of the tab page whose header contains pt, or -1 when pt is over no
@@ -246,14 +247,18 @@ Partial Class STEP_V1
         g.FillRectangle(coloredbrushbackege, e.Bounds) ' Filling all rectangles with a particular colour as we are going to put the headers and text in a particular following loop
         coloredbrushforege = New SolidBrush(Color.White) ' These brushes are meant for interior of the texts and can be changed accordingly..when I write in the tab headers and text.
         g.DrawString(s, TabControl1.Font, coloredbrushforege, tbrect1, strf1)
+        coloredbrushforege.Dispose()
+        strf1.Dispose()
         Dim tbrec3 As Rectangle
         tbrec3 = TabControl1.GetTabRect(TabControl1.TabPages.Count - 1)
         Dim dimm As RectangleF
         ' Starts 5 pixels above the last tab and is 5 pixels taller, so the fill also covers the
         ' band above the tab row.
-        dimm = New RectangleF(tbrec3.X + tbrec3.Width, tbrec3.Y - 5, TabControl1.Width - (tbrec3.X + tbrect1.Width), tbrec3.Height + 5) ' filling area after the last rectangle has been drawn from the end of the Tab
+        dimm = New RectangleF(tbrec3.X + tbrec3.Width, tbrec3.Y - 5, TabControl1.Width - (tbrec3.X + tbrec3.Width), tbrec3.Height + 5) ' filling area after the last rectangle has been drawn from the end of the Tab
+        coloredbrushbackege.Dispose()
         coloredbrushbackege = New SolidBrush(Color.FromArgb(33, 33, 146)) 'SystemBrushes.AppWorkspace
         e.Graphics.FillRectangle(coloredbrushbackege, dimm)
+        coloredbrushbackege.Dispose()
     End Sub
     Private Sub RichTextBox101_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox101.MouseUp
         ' Used to reset selection in the text box so that the images are not highlighted. 
@@ -446,6 +451,7 @@ Partial Class STEP_V1
         Else
             Dataset1.Text = ""
         End If
+        openfileDialog1.Dispose()
         ' Datasets becomes 1 even when the dialog is cancelled and Dataset1 is emptied.
         Datasets = 1
     End Sub

@@ -22,6 +22,7 @@ Partial Public Class STEP_V1
         Else
             Dataset2.Text = ""
         End If
+        TheFileDialog.Dispose()
 
 
     End Sub

@@ -490,6 +490,7 @@ minimizeCT:
             DBReader = dbCommand.ExecuteReader()
 
             ct = 0
+            Version_Row = 0
 
             If DBReader.HasRows Then
 
@@ -814,7 +815,7 @@ minimizeCT:
 
             ' Dataset 2's version rows start one row past Dataset 1's last row. Version_Row2 ends
             ' as one past the last row written.
-            ct = Version_Row + 1
+            ct = Version_Row
 
             If DBReader.HasRows Then
 
@@ -919,8 +920,8 @@ minimizeCT:
         ComboBox2.Enabled = True
         ComboBox4.Enabled = True
         Panel1.Enabled = True
-        ' Datasets records that a second dataset has been loaded.
-        Datasets = 2
+        ' Datasets records whether a second dataset has been loaded.
+        If Dataset2.Text = "" Then Datasets = 1 Else Datasets = 2
 
     End Sub
 

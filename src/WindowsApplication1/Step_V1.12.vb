@@ -1165,7 +1165,7 @@ Partial Public Class STEP_V1
 
         'Allows correct file format to be saved
 
-        If Val(Application.ProductVersion) < 12 Then
+        If Val(xlapp.Version) < 12 Then
             ' -4143 and 56 are Excel file-format codes: xlWorkbookNormal and xlExcel8, the 97-2003
             ' workbook format.
             xlbook.SaveAs(filename:=Savefile.Text, FileFormat:=-4143)

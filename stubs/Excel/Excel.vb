@@ -7,6 +7,8 @@ Namespace Excel
 Public Class Application
     Public ReadOnly Property Workbooks As New Workbooks
     Public Property DisplayAlerts As Boolean = True
+    ' The version of a current Excel, which saves in the 97-2003 format as code 56.
+    Public ReadOnly Property Version As String = "16.0"
 
     ' Nothing runs behind the object, so there is nothing to stop.
     Public Sub Quit()
