@@ -51,6 +51,7 @@ internal sealed class _SmallBasicProgram
     diff = rc - lc;
     rp = average_power - diff;
     lp = average_power + diff;
-    Motor.Start(legs, average_power);
+    Motor.Start(right_leg, rp);
+    Motor.Start(left_leg, lp);
   }
 }
