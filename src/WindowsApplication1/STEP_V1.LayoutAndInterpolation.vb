@@ -19,7 +19,7 @@ Partial Class STEP_V1
             Dimensions(J, 1) = (J * iHeight) / 100
         Next
         Fac2 = 9.75 'Find character height by creating a font of the default downloaded font type, using it on the textbox for its height to compare it with the system font
-        Comfont = New Font(Me.Font.FontFamily, TB_1_1.Font.Size - 0, GraphicsUnit.Point)
+        Comfont = New Font(Me.Font.FontFamily, TB_1_1.Font.Size, GraphicsUnit.Point)
         ' Font.GetHeight returns the line spacing in pixels, and the Single is rounded into the
         ' Integer. TreeView1 uses it to leave one text line plus 2 percent above itself.
         Fac = Comfont.GetHeight
@@ -260,7 +260,7 @@ Partial Class STEP_V1
         e.Graphics.FillRectangle(coloredbrushbackege, dimm)
         coloredbrushbackege.Dispose()
     End Sub
-    Private Sub RichTextBox101_SelectionChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox101.MouseUp
+    Private Sub RichTextBox101_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox101.MouseUp
         ' Used to reset selection in the text box so that the images are not highlighted. 
         If RichTextBox101.SelectionType = RichTextBoxSelectionTypes.Object Then
             ' A click that selects an embedded image is undone by collapsing the selection to zero
@@ -274,7 +274,7 @@ Partial Class STEP_V1
         ' date in the current culture shows.
         Date_Display.Text = DateTime.Now.Date
     End Sub
-    Sub Allow_Inteprolation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Allow_Inter.Click 'SECOND BUTTON ON INTERACTIN WIDTH 
+    Sub Allow_Interpolation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Allow_Inter.Click 'SECOND BUTTON ON INTERACTIN WIDTH 
         Dim i, j As Integer
         ' Items are appended to the lists; they are emptied only by Dis_Inter or Clear_Datasets.
         For i = 0 To First_Scen - 1 'Listing the scenario names in the comboboxes
@@ -301,7 +301,7 @@ Partial Class STEP_V1
         ComboBox4.Enabled = False
     End Sub
 
-    Sub Dis_Inteprolation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Dis_Inter.Click 'SECOND BUTTON ON INTERACTIN WIDTH 
+    Sub Dis_Interpolation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Dis_Inter.Click 'SECOND BUTTON ON INTERACTIN WIDTH 
         Dim i, j As Integer
         Int_Year_1_L.Items.Clear()
         Int_Year_1_U.Items.Clear()
@@ -406,7 +406,7 @@ Partial Class STEP_V1
             Int_Year_2_U.Text = MaxAS
         End If
     End Sub
-    Sub Int_Year_1_L_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_1_L.TextChanged
+    Sub Int_Year_1_L_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_1_L.TextChanged
         Dim i As Integer
         ' The bound is inclusive, covering rows 0 to countk + First_Scen. With no matching name
         ' the stored year keeps its previous value; with duplicate names the last match wins.
@@ -416,7 +416,7 @@ Partial Class STEP_V1
             End If
         Next
     End Sub
-    Sub Int_Year_1_U_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_1_U.TextChanged
+    Sub Int_Year_1_U_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_1_U.TextChanged
         Dim i As Integer
         For i = 0 To countk + First_Scen
             If scenario(i, 0) = Int_Year_1_U.Text Then
@@ -424,7 +424,7 @@ Partial Class STEP_V1
             End If
         Next
     End Sub
-    Sub Int_Year_2_L_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_2_L.TextChanged
+    Sub Int_Year_2_L_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_2_L.TextChanged
         Dim i As Integer
         For i = 0 To countk + First_Scen
             If scenario(i, 0) = Int_Year_2_L.Text Then
@@ -432,7 +432,7 @@ Partial Class STEP_V1
             End If
         Next
     End Sub
-    Sub Int_Year_2_U_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_2_U.TextChanged
+    Sub Int_Year_2_U_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Int_Year_2_U.TextChanged
         Dim i As Integer
         For i = 0 To countk + First_Scen
             If scenario(i, 0) = Int_Year_2_U.Text Then

@@ -4,7 +4,7 @@ Partial Public Class STEP_V1
 
     Protected WithEvents RichTextBox101 As System.Windows.Forms.RichTextBox
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub STEP_V1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Date_Display_Update()
         ' Owner-draw mode means the tab captions appear only if a DrawItem handler paints them.
         TabControl1.DrawMode = TabDrawMode.OwnerDrawFixed

@@ -215,7 +215,7 @@ Partial Public Class STEP_V1
 
                         ' Must run before the mapping below. It fills AreaArray and countarea from
                         ' the checked tree nodes.
-                        Main()
+                        ExtractCheckedAreas()
 
 
                         Dim OSR As IO.StreamReader
@@ -733,7 +733,7 @@ Partial Public Class STEP_V1
     ''' countarea is reset before the walk because ExtractTextFromNodes only adds to it. Afterwards
     ''' countarea equals the length of AreaArray.
     ''' </summary>
-    Private Sub Main()
+    Private Sub ExtractCheckedAreas()
 
         Dim Items As New List(Of String)
         countarea = 0

@@ -276,9 +276,9 @@ Partial Public Class STEP_V1
                 ' The interpolation mode is applied before the year boxes are filled from slots
                 ' 62-67.
                 If (Interpolate = True) Then
-                    Call Allow_Inteprolation_Click(sender, e)
+                    Call Allow_Interpolation_Click(sender, e)
                 Else
-                    Call Dis_Inteprolation_Click(sender, e)
+                    Call Dis_Interpolation_Click(sender, e)
                 End If
                 Int_Year_1.Text = Store_Code(62)
                 Int_Year_1_L.Text = Store_Code(63)
