@@ -30,9 +30,8 @@ Partial Public Class STEP_V1
         ' the upper ones. The loop ends when i reaches 3.
         Do
             If Interpolate = False Then
-                ' CDbl before CInt lets text such as "2020.0" parse; non-numeric text throws.
-                initialyear = CInt(CDbl(ComboBox1.Text))
-                comparisonyear = CInt(CDbl(ComboBox2.Text))
+                initialyear = CInt(ComboBox1.Text)
+                comparisonyear = CInt(ComboBox2.Text)
                 ' Scans every scenario entry; when more than one name matches, the last one wins.
                 ' Column 1 of the match is the key compared with splitdata column 5. If none
                 ' matches, the previous value is kept, which is 0 on first use.

@@ -17,9 +17,9 @@ Partial Public Class STEP_V1
     End Sub
 
     Private Sub load_Params_Click(sender As Object, e As EventArgs) Handles Load_Param.Click
-        Dim IntialLoc As String
+        Dim InitialLoc As String
         Dim openFIleDIalogue As New OpenFileDialog()
-        IntialLoc = Load_Param_Loc.Text
+        InitialLoc = Load_Param_Loc.Text
         openFIleDIalogue.InitialDirectory = mypath + "\STEP Params"
         openFIleDIalogue.Title = "Select a File"
         openFIleDIalogue.Filter = "Parameter files (*.PRM)|*.PRM|All files (*.*)|*.*"
@@ -31,7 +31,7 @@ Partial Public Class STEP_V1
         Datasets = 1
         ' TextChanged does not fire when the same file is chosen again, so the load is called
         ' directly to re-read it. On cancel the text becomes blank, and the handler finds no file.
-        If (Load_Param_Loc.Text = IntialLoc) Then
+        If (Load_Param_Loc.Text = InitialLoc) Then
             Load_Param_Loc_TextChanged(sender, e)
         End If
     End Sub
@@ -75,7 +75,6 @@ Partial Public Class STEP_V1
         ' A missing path, including the blank one left by a cancelled dialog, skips the whole
         ' restore.
         If (My.Computer.FileSystem.FileExists(Load_Param_Loc.Text) = True) Then
-            Dim openFIleDIalogue As New OpenFileDialog()
             Loop1 = 0
             Dim readText() As String = IO.File.ReadAllLines(Load_Param_Loc.Text)
             For Each line In readText
@@ -288,8 +287,8 @@ Partial Public Class STEP_V1
                 Int_Year_2_U.Text = Store_Code(67)
                 ' Slots 68 and 69 must hold numeric text, because blank text makes the conversion
                 ' raise an error. A saved 2031 reads back as 2031.
-                Max_Year = CInt(CDbl(Store_Code(68)))
-                Min_Year = CInt(CDbl(Store_Code(69)))
+                Max_Year = CInt(Store_Code(68))
+                Min_Year = CInt(Store_Code(69))
                 'To unclick all items
                 TreeView1.ExpandAll()
                 TreePages = TreeView1.Nodes
@@ -358,7 +357,6 @@ Partial Public Class STEP_V1
     Private Sub Save_Param_Loc_TextChanged(sender As Object, e As EventArgs) Handles SaveParam_Loc.TextChanged
         'Create the list of Areas for report writing
         Dim Loop1 As Integer
-        Dim TreeNodes As TreeView
         Dim Nodes As List(Of String)
 
 
@@ -442,15 +440,14 @@ Partial Public Class STEP_V1
         Store_Code(65) = Int_Year_2.Text
         Store_Code(66) = Int_Year_2_L.Text
         Store_Code(67) = Int_Year_2_U.Text
-        ' The Integer is stored as its decimal text, which the load reads back through CDbl.
+        ' The Integer is stored as its decimal text, which the load reads back with CInt.
         Store_Code(68) = Max_Year
         Store_Code(69) = Min_Year
 
         'Areas to analyse
-        TreeNodes = TreeView1
         Nodes = New List(Of String)
         countarea = 0
-        ExtractTextFromNodes(TreeNodes.Nodes, Nodes)
+        ExtractTextFromNodes(TreeView1.Nodes, Nodes)
         AreaArray = Nodes.ToArray
         Dim maxarray As Integer
         ' With no names, the upper bound is -1 and nothing is copied into the area slots.
