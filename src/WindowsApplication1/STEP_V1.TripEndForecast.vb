@@ -35,9 +35,8 @@ Partial Public Class STEP_V1
             ' with the same Combo targets the same file.
             workbk.SaveAs("D:\TEMPRO\STEMPRO\STEMPRO\bin\Debug\Planning Data\Checks_Forecast_Tripends_" & Combo & "1.xlsx")
         End If
-        ' The base year is fixed here and also written directly as 2007 in the dataset filters
-        ' below. Both must change together, or the compound growth exponent and the base data
-        ' disagree.
+        ' The base year is fixed here. The dataset filters below and the compound growth exponent
+        ' both take it from BaseYear.
         BaseYear = 2007
         ' Combo decides both the forecast year and the control whose scenario label is read below.
         ' Values 1 and 2 use the combo boxes, and 3 to 6 use the intermediate-year fields.
@@ -80,7 +79,6 @@ Partial Public Class STEP_V1
             Next
         End If
 
-        Dim sraccess(1500) As String
         ' The flag makes Populate_SRArray run once per form instance. Later calls reuse the sr
         ' arrays it filled.
         If Called_Populate_SRArray = False Then
@@ -104,10 +102,10 @@ Partial Public Class STEP_V1
             worksheet13.name = "TAVArray"
             worksheet14.name = "TMfSArray"
         End If
-        ' Any dataset whose year field equals 2007 counts as the base. Column 0 is copied as is,
-        ' and columns 1-8 come from source columns 6-13.
+        ' Any dataset whose year field equals BaseYear counts as the base. Column 0 is copied as
+        ' is, and columns 1-8 come from source columns 6-13.
         For t = 0 To countk + First_Scen
-            If splitdata(t, 0, 4) = 2007 Then
+            If splitdata(t, 0, 4) = BaseYear Then
                 For y = 0 To 8
                     For x = 0 To 711
                         If y = 0 Then
@@ -121,7 +119,7 @@ Partial Public Class STEP_V1
             End If
         Next
         For t = 0 To countk + First_Scen
-            If splitdata(t, 0, 4) = 2007 Then
+            If splitdata(t, 0, 4) = BaseYear Then
                 For x = 0 To 711
                     c = 0
                     ' Regroups base-year columns so that every 11 source columns give 9 outputs.
@@ -427,23 +425,14 @@ Partial Public Class STEP_V1
             Next
         Next
 
-        Dim pop1array(1500, 100) As Double
-        Dim pp1array(1500, 100) As Double
-        Dim pp2array(1500, 100) As Double
-        Dim emp1array(1500, 100) As Double
-        Dim enrol1array(1500, 100) As Double
-        Dim enrol2array(1500, 100) As Double
         Dim emp2array(1500, 100) As Double
         Dim ax2array(1500, 100) As Double
         Dim pop2array(1500, 100) As Double
         Dim mfs2array(1500, 100) As Double
         Dim tava2array(1500, 100) As Double
         Dim tmpssarray(1500, 100) As Double
-        Dim ax1array(1500, 100) As Double
-        Dim px1array(1500, 100) As Double
         Dim tmpssadjarray(1500, 100) As Double
         Dim cav2array(1500, 100) As Double
-        Dim dx1array(1500, 100) As Double
         Dim disc2array(1500, 100) As Double
         Dim tavdest2array(1500, 100) As Double
         Dim mfsdest2array(1500, 100) As Double
@@ -454,23 +443,14 @@ Partial Public Class STEP_V1
         Dim nh2array(1500, 100) As Double
         Dim nk_tot2array(1500, 100) As Double
         Dim blank2array(1500, 100) As Double
-        Dim gx1array(1500, 100) As Double
-        Dim gx2array(1500, 100) As Double
-        Dim epx1array(1500, 100) As Double
-        Dim tavarray(1500, 100) As Double
-        Dim tempe1array(1500, 100) As Double
-        Dim tempe2array(1500, 100) As Double
         Dim epx2array(1500, 100) As Double
         Dim dx2array(1500, 100) As Double
         Dim px2array(1500, 100) As Double
         Dim mfsfcarray(1500, 100) As Double
         Dim tavafcarray(1500, 100) As Double
         Dim tmpssfcarray(1500, 100) As Double
-        Dim emp3array(1500, 100) As Double
-        Dim vtemparray(1500, 100) As Double
         Dim tmpssadjfcarray(1500, 100) As Double
         Dim cavfcarray(1500, 100) As Double
-        Dim vhd2array(1500, 100) As Double
         Dim discfcarray(1500, 100) As Double
         Dim tavdestfcarray(1500, 100) As Double
         Dim mfsdestfcarray(1500, 100) As Double
@@ -742,7 +722,6 @@ Partial Public Class STEP_V1
                 If y < 4 Then Tripends(x, y) = splitdata(1, x, y)
                 If y >= 4 And y < 18 Then
                     Tripends(x, y) = px2array(x, (y - 3))
-                    temp = px2array(x, (y - 3))
                 End If
                 If y >= 18 And y < 32 Then Tripends(x, y) = dx2array(x, (y - 17))
                 If y >= 32 And y < 46 Then Tripends(x, y) = epx2array(x, (y - 31))
@@ -761,7 +740,6 @@ Partial Public Class STEP_V1
                 If y >= 214 And y < 228 Then Tripends(x, y) = nhfcarray(x, (y - 213))
                 If y >= 228 And y < 242 Then Tripends(x, y) = nk_totfcarray(x, (y - 227))
                 If y >= 242 And y < 256 Then Tripends(x, y) = blankfcarray(x, (y - 241))
-                temp = Tripends(x, y)
 
             Next
         Next
