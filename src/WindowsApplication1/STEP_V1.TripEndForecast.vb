@@ -88,10 +88,10 @@ Partial Public Class STEP_V1
 
         Dim Attrnextyear(5800, 150) As Double
         Dim Attrnextyearcheck(720, 150) As Double
-        Dim Attrnextprodcheck(5800, 150) As Double
+        Dim Attrbaseyear(5800, 150) As Double
         Dim Attrbase(720, 150) As Double
         Dim Attrcopy(5800, 150) As Double
-        Dim Attrnextprodcopy(5800, 150) As Double
+        Dim Attrbasecopy(5800, 150) As Double
         If User = "CYVIVIA" Then
             worksheet11 = workbk.Worksheets("sheet3")
             worksheet12 = workbk.Worksheets("sheet4")
@@ -129,16 +129,16 @@ Partial Public Class STEP_V1
                     For y = 0 To 71
                         g = (y + c + 1) Mod 11
                         If g = 1 Or g = 2 Then
-                            Attrnextprodcheck(x, y) = splitdata(t, x, y + 14 + c)
+                            Attrbaseyear(x, y) = splitdata(t, x, y + 14 + c)
                         End If
                         If g = 3 Or g = 4 Or g = 7 Or g = 8 Or g = 9 Then
-                            Attrnextprodcheck(x, y) = splitdata(t, x, y + 16 + c)
+                            Attrbaseyear(x, y) = splitdata(t, x, y + 16 + c)
                         End If
                         If g = 5 Or g = 6 Then
-                            Attrnextprodcheck(x, y) = splitdata(t, x, y + 12 + c) + splitdata(t, x, y + 16 + c)
+                            Attrbaseyear(x, y) = splitdata(t, x, y + 12 + c) + splitdata(t, x, y + 16 + c)
                         End If
                         If g = 9 Then c = c + 2
-                        If User = "CYVIVIA" AndAlso x < 5 Then worksheet12.cells(x + 1, y + 1) = Attrnextprodcheck(x, y)
+                        If User = "CYVIVIA" AndAlso x < 5 Then worksheet12.cells(x + 1, y + 1) = Attrbaseyear(x, y)
                     Next
                 Next
             End If
@@ -189,27 +189,27 @@ Partial Public Class STEP_V1
                 For g = 0 To 7
                     If y = 0 Or y = 1 Or y = 2 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + y)
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + y)
+                        Attrbasecopy(x, y + g * 11) = Attrbaseyear(x, g * 9 + y)
                     End If
                     If y = 5 Or y = 6 Or y = 9 Or y = 10 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, (g * 9) + y - 2)
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, (g * 9) + y - 2)
+                        Attrbasecopy(x, y + g * 11) = Attrbaseyear(x, (g * 9) + y - 2)
                     End If
                     If y = 3 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 5) * sr17array(0, 0)
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 5) * sr17array(0, 0)
+                        Attrbasecopy(x, y + g * 11) = Attrbaseyear(x, g * 9 + 5) * sr17array(0, 0)
                     End If
                     If y = 4 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 6) * sr17array(0, 1)
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 6) * sr17array(0, 1)
+                        Attrbasecopy(x, y + g * 11) = Attrbaseyear(x, g * 9 + 6) * sr17array(0, 1)
                     End If
                     If y = 7 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 5) * (1 - sr17array(0, 0))
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 5) * (1 - sr17array(0, 0))
+                        Attrbasecopy(x, y + g * 11) = Attrbaseyear(x, g * 9 + 5) * (1 - sr17array(0, 0))
                     End If
                     If y = 8 Then
                         Attrcopy(x, y + g * 11) = Attrnextyear(x, g * 9 + 6) * (1 - sr17array(0, 1))
-                        Attrnextprodcopy(x, y + g * 11) = Attrnextprodcheck(x, g * 9 + 6) * (1 - sr17array(0, 1))
+                        Attrbasecopy(x, y + g * 11) = Attrbaseyear(x, g * 9 + 6) * (1 - sr17array(0, 1))
                     End If
                 Next
             Next
@@ -221,7 +221,7 @@ Partial Public Class STEP_V1
             For x = 0 To 711
                 For y = 0 To 79
                     If x < 5 Then worksheet15.cells(x + 1, y + 1) = Attrcopy(x, y)
-                    If x < 5 Then worksheet15.cells(x + 11, y + 1) = Attrnextprodcopy(x, y)
+                    If x < 5 Then worksheet15.cells(x + 11, y + 1) = Attrbasecopy(x, y)
                 Next
             Next
         End If
@@ -230,64 +230,64 @@ Partial Public Class STEP_V1
             worksheet16 = workbk.Worksheets("sheet12")
             worksheet16.name = "AttrfactorsArray"
         End If
-        ' Attrfactors holds weighted forecast-year totals and Attrgrowth1 the matching base-year
-        ' totals. Their ratio is the growth, for example 150 / 100 = 1.5. When a forecast total is
-        ' zero, both are set to 1 so that the growth becomes 1.
+        ' Attrfactors holds weighted forecast-year totals and Attrbasefactors the matching
+        ' base-year totals. Their ratio is the growth, for example 150 / 100 = 1.5. When a forecast
+        ' total is zero, both are set to 1 so that the growth becomes 1.
         Dim attrfactors(720, 100) As Double
-        Dim Attrgrowth1(720, 100) As Double
+        Dim Attrbasefactors(720, 100) As Double
         Dim Attrgrowth(720, 100) As Double
         For x = 0 To 711
             If Attrnextyearcheck(x, 2) * sr18array(0, 0) = 0 Then
                 Attrfactors(x, 0) = 1
-                Attrgrowth1(x, 0) = 1
+                Attrbasefactors(x, 0) = 1
             Else
                 Attrfactors(x, 0) = Attrnextyearcheck(x, 2) * sr18array(0, 0)
-                Attrgrowth1(x, 0) = Attrbase(x, 2) * sr18array(0, 0)
+                Attrbasefactors(x, 0) = Attrbase(x, 2) * sr18array(0, 0)
             End If
 
             If (Attrnextyearcheck(x, 1) + Attrnextyearcheck(x, 3) + Attrnextyearcheck(x, 4) + Attrnextyearcheck(x, 5) + Attrnextyearcheck(x, 6) + Attrnextyearcheck(x, 7) + Attrnextyearcheck(x, 8)) * sr18array(2, 1) = 0 Then
                 Attrfactors(x, 1) = 1
-                Attrgrowth1(x, 1) = 1
+                Attrbasefactors(x, 1) = 1
             Else
                 Attrfactors(x, 1) = (Attrnextyearcheck(x, 1) + Attrnextyearcheck(x, 3) + Attrnextyearcheck(x, 4) + Attrnextyearcheck(x, 5) + Attrnextyearcheck(x, 6) + Attrnextyearcheck(x, 7) + Attrnextyearcheck(x, 8)) * sr18array(2, 1)
-                Attrgrowth1(x, 1) = (Attrbase(x, 1) + Attrbase(x, 3) + Attrbase(x, 4) + Attrbase(x, 5) + Attrbase(x, 6) + Attrbase(x, 7) + Attrbase(x, 8)) * sr18array(2, 1)
+                Attrbasefactors(x, 1) = (Attrbase(x, 1) + Attrbase(x, 3) + Attrbase(x, 4) + Attrbase(x, 5) + Attrbase(x, 6) + Attrbase(x, 7) + Attrbase(x, 8)) * sr18array(2, 1)
             End If
 
             If Attrnextyearcheck(x, 4) * sr18array(6, 3) + Attrnextyearcheck(x, 8) * sr18array(7, 4) + Attrnextyearcheck(x, 1) * sr18array(1, 8) + Attrnextyearcheck(x, 3) * sr18array(12, 9) = 0 Then
                 Attrfactors(x, 2) = 1
-                Attrgrowth1(x, 2) = 1
+                Attrbasefactors(x, 2) = 1
             Else
                 Attrfactors(x, 2) = Attrnextyearcheck(x, 4) * sr18array(6, 3) + Attrnextyearcheck(x, 8) * sr18array(7, 4) + Attrnextyearcheck(x, 1) * sr18array(1, 8) + Attrnextyearcheck(x, 3) * sr18array(12, 9)
-                Attrgrowth1(x, 2) = Attrbase(x, 4) * sr18array(6, 3) + Attrbase(x, 8) * sr18array(7, 4) + Attrbase(x, 1) * sr18array(1, 8) + Attrbase(x, 3) * sr18array(12, 9)
+                Attrbasefactors(x, 2) = Attrbase(x, 4) * sr18array(6, 3) + Attrbase(x, 8) * sr18array(7, 4) + Attrbase(x, 1) * sr18array(1, 8) + Attrbase(x, 3) * sr18array(12, 9)
             End If
 
             ' Factors 3, 4 and 5 use the same formula, so their growth values are always equal.
             If Attrnextyearcheck(x, 7) * sr18array(2, 2) = 0 Then
                 Attrfactors(x, 3) = 1
-                Attrgrowth1(x, 3) = 1
+                Attrbasefactors(x, 3) = 1
             Else
                 Attrfactors(x, 3) = Attrnextyearcheck(x, 7) * sr18array(2, 2)
-                Attrgrowth1(x, 3) = Attrbase(x, 7) * sr18array(2, 2)
+                Attrbasefactors(x, 3) = Attrbase(x, 7) * sr18array(2, 2)
             End If
 
             If Attrnextyearcheck(x, 7) * sr18array(2, 2) = 0 Then
                 Attrfactors(x, 4) = 1
-                Attrgrowth1(x, 4) = 1
+                Attrbasefactors(x, 4) = 1
             Else
                 Attrfactors(x, 4) = Attrnextyearcheck(x, 7) * sr18array(2, 2)
-                Attrgrowth1(x, 4) = Attrbase(x, 7) * sr18array(2, 2)
+                Attrbasefactors(x, 4) = Attrbase(x, 7) * sr18array(2, 2)
             End If
 
             If Attrnextyearcheck(x, 7) * sr18array(2, 2) = 0 Then
                 Attrfactors(x, 5) = 1
-                Attrgrowth1(x, 5) = 1
+                Attrbasefactors(x, 5) = 1
             Else
                 Attrfactors(x, 5) = Attrnextyearcheck(x, 7) * sr18array(2, 2)
-                Attrgrowth1(x, 5) = Attrbase(x, 7) * sr18array(2, 2)
+                Attrbasefactors(x, 5) = Attrbase(x, 7) * sr18array(2, 2)
             End If
 
             For y = 0 To 5
-                If User = "CYVIVIA" AndAlso x < 5 Then worksheet16.cells(x + 1, y + 1) = Attrgrowth1(x, y)
+                If User = "CYVIVIA" AndAlso x < 5 Then worksheet16.cells(x + 1, y + 1) = Attrbasefactors(x, y)
                 If User = "CYVIVIA" AndAlso x < 5 Then worksheet16.cells(x + 11, y + 1) = Attrfactors(x, y)
             Next
         Next
@@ -302,10 +302,10 @@ Partial Public Class STEP_V1
             For y = 0 To 5
                 ' A zero base total gives growth 1 instead of dividing. This also covers a zone
                 ' with forecast activity but no base activity.
-                If Attrgrowth1(x, y) = 0 Then
+                If Attrbasefactors(x, y) = 0 Then
                     Attrgrowth(x, y) = 1
                 Else
-                    Attrgrowth(x, y) = Attrfactors(x, y) / Attrgrowth1(x, y)
+                    Attrgrowth(x, y) = Attrfactors(x, y) / Attrbasefactors(x, y)
                 End If
                 If User = "CYVIVIA" AndAlso x < 5 Then worksheet17.cells(x + 1, y + 1) = Attrgrowth(x, y)
             Next
@@ -315,7 +315,7 @@ Partial Public Class STEP_V1
         ' Each of these arrays holds 37 × 1001 × 101 doubles, about 30 MB each, and they are
         ' allocated on every call.
         Dim Avgmfsarrays(36, 1000, 100) As Double 'year 2
-        Dim avgandmfsquery(36, 1000, 100) As Double 'year 1
+        Dim Avgmfsbasearrays(36, 1000, 100) As Double 'year 1
         ' Each of the 36 sets scales the expanded columns of each group t by that group's row of
         ' SRARRAY.
         For s = 1 To 36
@@ -323,7 +323,7 @@ Partial Public Class STEP_V1
                 For t = 0 To 7
                     For x = 0 To 711
                         Avgmfsarrays(s, x, y + t * 11) = Attrcopy(x, y + t * 11) * SRARRAY(s, t, y)
-                        avgandmfsquery(s, x, y + t * 11) = Attrnextprodcopy(x, y + t * 11) * SRARRAY(s, t, y)
+                        Avgmfsbasearrays(s, x, y + t * 11) = Attrbasecopy(x, y + t * 11) * SRARRAY(s, t, y)
                     Next
                 Next
             Next
@@ -344,7 +344,7 @@ Partial Public Class STEP_V1
         Dim v As Integer = 1
         Dim p As Integer = 2
         Dim q As Integer = 3
-        Dim n As String
+        Dim forecastsum As String
         Dim tripendsum As String
         ' u, v, p and q mark output columns in steps of four: y = 0, 1, 2 and 3 match u, v, p and
         ' q, then y = 4 matches u again. Each CInt((u + 4) / 4) style index gives set s = y \ 4 +
@@ -357,33 +357,33 @@ Partial Public Class STEP_V1
             p = 2
             q = 3
             For y = 0 To 143
-                n = 0
+                forecastsum = 0
                 tripendsum = 0
                 For j = 0 To 10
                     k = j * 8
                     If y = u Then
-                        n = n + Avgmfsarrays(CInt((u + 4) / 4), x, k) + Avgmfsarrays(CInt((u + 4) / 4), x, k + 2) + Avgmfsarrays(CInt((u + 4) / 4), x, k + 5)
-                        tripendsum = tripendsum + avgandmfsquery(CInt((u + 4) / 4), x, k) + avgandmfsquery(CInt((u + 4) / 4), x, k + 2) + avgandmfsquery(CInt((u + 4) / 4), x, k + 5)
+                        forecastsum = forecastsum + Avgmfsarrays(CInt((u + 4) / 4), x, k) + Avgmfsarrays(CInt((u + 4) / 4), x, k + 2) + Avgmfsarrays(CInt((u + 4) / 4), x, k + 5)
+                        tripendsum = tripendsum + Avgmfsbasearrays(CInt((u + 4) / 4), x, k) + Avgmfsbasearrays(CInt((u + 4) / 4), x, k + 2) + Avgmfsbasearrays(CInt((u + 4) / 4), x, k + 5)
                     End If
                     If y = v Then
-                        n = n + Avgmfsarrays(CInt((v + 3) / 4), x, k + 1)
-                        tripendsum = tripendsum + avgandmfsquery(CInt((v + 3) / 4), x, k + 1)
+                        forecastsum = forecastsum + Avgmfsarrays(CInt((v + 3) / 4), x, k + 1)
+                        tripendsum = tripendsum + Avgmfsbasearrays(CInt((v + 3) / 4), x, k + 1)
                     End If
                     If y = p Then
-                        n = n + Avgmfsarrays(CInt((p + 2) / 4), x, k + 3) + Avgmfsarrays(CInt((p + 2) / 4), x, k + 6)
-                        tripendsum = tripendsum + avgandmfsquery(CInt((p + 2) / 4), x, k + 3) + avgandmfsquery(CInt((p + 2) / 4), x, k + 6)
+                        forecastsum = forecastsum + Avgmfsarrays(CInt((p + 2) / 4), x, k + 3) + Avgmfsarrays(CInt((p + 2) / 4), x, k + 6)
+                        tripendsum = tripendsum + Avgmfsbasearrays(CInt((p + 2) / 4), x, k + 3) + Avgmfsbasearrays(CInt((p + 2) / 4), x, k + 6)
                     End If
                     If y = q Then
-                        n = n + Avgmfsarrays(CInt((q + 1) / 4), x, k + 4) + Avgmfsarrays(CInt((q + 1) / 4), x, k + 7)
-                        tripendsum = tripendsum + avgandmfsquery(CInt((q + 1) / 4), x, k + 4) + avgandmfsquery(CInt((q + 1) / 4), x, k + 7)
+                        forecastsum = forecastsum + Avgmfsarrays(CInt((q + 1) / 4), x, k + 4) + Avgmfsarrays(CInt((q + 1) / 4), x, k + 7)
+                        tripendsum = tripendsum + Avgmfsbasearrays(CInt((q + 1) / 4), x, k + 4) + Avgmfsbasearrays(CInt((q + 1) / 4), x, k + 7)
                     End If
                 Next
-                ' Turning a zero sum into 1 keeps the division below finite. n and tripendsum
-                ' start again from 0 for every output column.
-                If n = 0 Then
+                ' Turning a zero sum into 1 keeps the division below finite. forecastsum and
+                ' tripendsum start again from 0 for every output column.
+                If forecastsum = 0 Then
                     ppearray(x, y) = 1
                 Else
-                    ppearray(x, y) = n
+                    ppearray(x, y) = forecastsum
                 End If
                 If tripendsum = 0 Then
                     ppexearray(x, y) = 1
