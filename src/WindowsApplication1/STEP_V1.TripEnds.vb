@@ -13,9 +13,9 @@ Partial Public Class STEP_V1
 
         'This sub takes the tripend splits and applies them to the tripend matrices to compare the choice available model with the base year model
 
-        'Selection for the base time period
+        'Interpolation pass: 1 for the lower-year scenarios, 2 for the upper
 
-        Dim base_time As Integer = 1
+        Dim interyr As Integer = 1
 
         'Define variables used to read in tripend data
         Dim TIME As Integer
@@ -23,7 +23,7 @@ Partial Public Class STEP_V1
 
         Dim Forecast_Diff1(,) As Object
         Dim Forecast_Diff2(,) As Double
-        Dim Total_Benefit2(,) As Double
+        Dim Growth_Factors(,) As Double
         Dim Process1(,) As Double
         Dim Process2(,) As Double
 
@@ -36,8 +36,8 @@ Partial Public Class STEP_V1
         Dim KK_YEAR As Integer
 
         'Scenario years and codes of the initial and comparison model
-        Dim ar As Integer
-        Dim as1 As Integer
+        Dim Year1 As Integer
+        Dim Year2 As Integer
         Dim Year1_Scen As Integer
         Dim Year2_Scen As Integer
 
@@ -153,14 +153,14 @@ Partial Public Class STEP_V1
 
         Do
 
-            ' Without interpolation this loop body runs once, because base_time stays 1. With
-            ' interpolation, base_time becomes 2 after the lower-year pass, giving one more pass
+            ' Without interpolation this loop body runs once, because interyr stays 1. With
+            ' interpolation, interyr becomes 2 after the lower-year pass, giving one more pass
             ' on the upper years. It then becomes 3, which ends the loop.
             If Interpolate = False Then
-                ar = CInt(ComboBox1.Text)
-                as1 = CInt(ComboBox2.Text)
-                ' Here ar and as1 come straight from ComboBox1 and ComboBox2, and CInt throws if
-                ' either is not a number. Only the scenario codes are looked up. With Datasets
+                Year1 = CInt(ComboBox1.Text)
+                Year2 = CInt(ComboBox2.Text)
+                ' Here Year1 and Year2 come straight from ComboBox1 and ComboBox2, and CInt throws
+                ' if either is not a number. Only the scenario codes are looked up. With Datasets
                 ' other than 1, the comparison code comes from scenario2 instead of scenario.
                 For KK = 0 To code - 1
                     If ComboBox3.Text = scenario(KK, 0) Then
@@ -176,25 +176,25 @@ Partial Public Class STEP_V1
                 Next
             Else
                 ' scenario column 1 supplies the scenario code and column 2 the model year.
-                ' base_time picks the lower labels on the first pass and the upper labels on the
+                ' interyr picks the lower labels on the first pass and the upper labels on the
                 ' second. When several entries share a label, the last one wins. An unmatched
                 ' label leaves the previous pass's value, or 0 on the first pass.
                 For KK = 0 To code - 1
-                    If base_time = 1 And Int_Year_1_L.Text = scenario(KK, 0) Then
+                    If interyr = 1 And Int_Year_1_L.Text = scenario(KK, 0) Then
                         Year1_Scen = CInt(scenario(KK, 1))
-                        ar = CInt(scenario(KK, 2))
+                        Year1 = CInt(scenario(KK, 2))
                     End If
-                    If base_time = 1 And Int_Year_2_L.Text = scenario(KK, 0) Then
+                    If interyr = 1 And Int_Year_2_L.Text = scenario(KK, 0) Then
                         Year2_Scen = CInt(scenario(KK, 1))
-                        as1 = CInt(scenario(KK, 2))
+                        Year2 = CInt(scenario(KK, 2))
                     End If
-                    If base_time = 2 And Int_Year_1_U.Text = scenario(KK, 0) Then
+                    If interyr = 2 And Int_Year_1_U.Text = scenario(KK, 0) Then
                         Year1_Scen = CInt(scenario(KK, 1))
-                        ar = CInt(scenario(KK, 2))
+                        Year1 = CInt(scenario(KK, 2))
                     End If
-                    If base_time = 2 And Int_Year_2_U.Text = scenario(KK, 0) Then
+                    If interyr = 2 And Int_Year_2_U.Text = scenario(KK, 0) Then
                         Year2_Scen = CInt(scenario(KK, 1))
-                        as1 = CInt(scenario(KK, 2))
+                        Year2 = CInt(scenario(KK, 2))
                     End If
                 Next
             End If
@@ -252,7 +252,7 @@ Partial Public Class STEP_V1
                 ' Only splitdata blocks whose row 0 carries this year (column 4) and scenario code
                 ' (column 5) are used. If several blocks match, their totals add up. Columns 14 to
                 ' 101 hold the 88 FF entries.
-                If splitdata(KK, 0, 4) = ar And splitdata(KK, 0, 5) = Year1_Scen Then
+                If splitdata(KK, 0, 4) = Year1 And splitdata(KK, 0, 5) = Year1_Scen Then
                     For PURP = 0 To 7
                         For FF = 0 To 87
                             For H = 0 To 711
@@ -270,7 +270,7 @@ Partial Public Class STEP_V1
 
             'base year tripends by purpose and time period
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = ar And splitdata(KK, 0, 5) = Year1_Scen Then
+                If splitdata(KK, 0, 4) = Year1 And splitdata(KK, 0, 5) = Year1_Scen Then
                     For H = 0 To 711
                         For PURP = 0 To 7
                             For FF = 0 To 87
@@ -292,7 +292,7 @@ Partial Public Class STEP_V1
             'comparison year purpose totals
             For KK = 0 To countk
                 ' Same block selection, using the comparison year and scenario code.
-                If splitdata(KK, 0, 4) = as1 And splitdata(KK, 0, 5) = Year2_Scen Then
+                If splitdata(KK, 0, 4) = Year2 And splitdata(KK, 0, 5) = Year2_Scen Then
                     For PURP = 0 To 7
                         For FF = 0 To 87
                             For H = 0 To 711
@@ -306,7 +306,7 @@ Partial Public Class STEP_V1
             ReDim HO_Temp_10_Year2(0 To 711, 0 To 750)
 
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = as1 And splitdata(KK, 0, 5) = Year2_Scen Then
+                If splitdata(KK, 0, 4) = Year2 And splitdata(KK, 0, 5) = Year2_Scen Then
                     For H = 0 To 711
                         HOT_col = 0
                         For PURP = 0 To 7
@@ -360,7 +360,7 @@ Partial Public Class STEP_V1
 
             'attraction based purpose totals for the base year
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = ar And splitdata(KK, 0, 5) = Year1_Scen Then
+                If splitdata(KK, 0, 4) = Year1 And splitdata(KK, 0, 5) = Year1_Scen Then
                     For H = 0 To 711
                         ' Each purpose's attraction-based value is a fixed combination of
                         ' splitdata columns 6 and 8 to 13, each weighted by its ATTfactor entry.
@@ -387,7 +387,7 @@ Partial Public Class STEP_V1
 
             'attraction based purpose totals for the comparison year
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = as1 And splitdata(KK, 0, 5) = Year2_Scen Then
+                If splitdata(KK, 0, 4) = Year2 And splitdata(KK, 0, 5) = Year2_Scen Then
                     For H = 0 To 711
                         Year_2_Adj(H, 0) = splitdata(KK, H, 6) * ATTfactor(0, 0)
                         sum_Year2_TE(0, 0) = sum_Year2_TE(0, 0) + Year_2_Adj(H, 0)
@@ -470,20 +470,20 @@ Partial Public Class STEP_V1
             If Interpolate = True Then
                 For H = 0 To 711
                     For CC = 0 To 287
-                        ' Slots 0 to 3 receive the lower-year pass (base_time 1) and slots 4 to 7
-                        ' the upper-year pass (base_time 2). The order within each group is
+                        ' Slots 0 to 3 receive the lower-year pass (interyr 1) and slots 4 to 7
+                        ' the upper-year pass (interyr 2). The order within each group is
                         ' initial HO, initial non-HO, comparison HO, comparison non-HO. Only
                         ' columns 0 to 287 are kept.
-                        Intermatrix((base_time - 1) * 4 + 0, H, CC) = TE_10_Year1(H, CC)
-                        Intermatrix((base_time - 1) * 4 + 1, H, CC) = NonHO_Year1(H, CC)
-                        Intermatrix((base_time - 1) * 4 + 2, H, CC) = TE_10_Year2(H, CC)
-                        Intermatrix((base_time - 1) * 4 + 3, H, CC) = NonHO_Year2(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 0, H, CC) = TE_10_Year1(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 1, H, CC) = NonHO_Year1(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 2, H, CC) = TE_10_Year2(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 3, H, CC) = NonHO_Year2(H, CC)
                     Next
                 Next
-                base_time = base_time + 1
+                interyr = interyr + 1
             End If
 
-        Loop While base_time = 2
+        Loop While interyr = 2
 
         'interpolate between the lower and upper model years
         If Interpolate = True Then
@@ -515,7 +515,7 @@ Partial Public Class STEP_V1
         ReDim Forecast_Diff1(0 To 750, 0 To 126)
         ReDim Process2(0 To 750, 0 To 126)
 
-        Dim New_Car_Type As Integer
+        Dim Period_Col As Integer
 
         Dim NC_Counter As Integer
 
@@ -525,32 +525,32 @@ Partial Public Class STEP_V1
         Dim PT_Type As String = "AM (0700-0959)"
 
 
-        ' New_Car_Type is the period's first column within each 36-column purpose block: AM 0, IP
+        ' Period_Col is the period's first column within each 36-column purpose block: AM 0, IP
         ' 6, PM 12, early/late 18, Saturday 24, Sunday 30. TIME is one past its last column. If no
         ' period button is checked, both stay 0.
         If AM.Checked = True Then
-            New_Car_Type = 0
+            Period_Col = 0
             TIME = 6
             PT_Type = "AM (0700-0959)"
 
         ElseIf IP.Checked = True Then
-            New_Car_Type = 6
+            Period_Col = 6
             TIME = 12
             PT_Type = "IP (1000-1559)"
         ElseIf PM.Checked = True Then
-            New_Car_Type = 12
+            Period_Col = 12
             TIME = 18
             PT_Type = "PM (1600-1859)"
         ElseIf OFFPEAK.Checked = True Then
-            New_Car_Type = 18
+            Period_Col = 18
             TIME = 24
             PT_Type = "Early/Late (0000-0659 & 1900-2359)"
         ElseIf SAT.Checked = True Then
-            New_Car_Type = 24
+            Period_Col = 24
             TIME = 30
             PT_Type = "Saturday (All day)"
         ElseIf SUN.Checked = True Then
-            New_Car_Type = 30
+            Period_Col = 30
             TIME = 36
             PT_Type = "Sunday (All day)"
         End If
@@ -561,15 +561,15 @@ Partial Public Class STEP_V1
 
 
             If SAT.Checked = True Then
-                New_Car_Type = 24
+                Period_Col = 24
             ElseIf SUN.Checked = True Then
-                New_Car_Type = 30
+                Period_Col = 30
             End If
 
             NC_Counter = 12
 
-            Dim TIMER As Integer
-            TIMER = 36
+            Dim Block_Width As Integer
+            Block_Width = 36
 
             Dim ID As Integer
 
@@ -583,19 +583,19 @@ Partial Public Class STEP_V1
 
                 For j = 0 To 711
 
-                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, New_Car_Type)
-                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, New_Car_Type)
+                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, Period_Col)
+                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, Period_Col)
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -607,15 +607,15 @@ Partial Public Class STEP_V1
             'This is to collect the non-HO sections which have a 13th column
 
             If SAT.Checked = True Then
-                ' The HO loop left New_Car_Type past the last block, so it is set back to the
+                ' The HO loop left Period_Col past the last block, so it is set back to the
                 ' period start before the non-HO pass.
-                New_Car_Type = 24
+                Period_Col = 24
             ElseIf SUN.Checked = True Then
-                New_Car_Type = 30
+                Period_Col = 30
             End If
 
             NC_Counter = 13
-            TIMER = 36
+            Block_Width = 36
             ID = 0
 
             ' Non-HO values go to the odd columns 13 to 107, interleaved with the HO columns
@@ -624,19 +624,19 @@ Partial Public Class STEP_V1
 
                 For j = 0 To 711
 
-                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, New_Car_Type)
-                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, New_Car_Type)
+                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, Period_Col)
+                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, Period_Col)
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -658,14 +658,14 @@ Partial Public Class STEP_V1
                 Dim START_STOP As Integer
                 START_STOP = 6
 
-                Dim TIMER As Integer
-                TIMER = 36
+                Dim Block_Width As Integer
+                Block_Width = 36
 
                 Dim ID As Integer
 
                 ID = 0
 
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 108
 
@@ -675,20 +675,20 @@ Partial Public Class STEP_V1
                         ' are added and divided by 5. Example: 100, 200, 150 and 50 give 500 / 5 =
                         ' 100. The highest column read is 252 + 5 + 18 = 275, inside the 288
                         ' purpose columns.
-                        Year_1_Start(j, NC_Counter) = TE_10_Year1(j, New_Car_Type) / 5 + TE_10_Year1(j, New_Car_Type + 6) / 5 + TE_10_Year1(j, New_Car_Type + 12) / 5 + TE_10_Year1(j, New_Car_Type + 18) / 5
-                        Year_2_End(j, NC_Counter) = TE_10_Year2(j, New_Car_Type) / 5 + TE_10_Year2(j, New_Car_Type + 6) / 5 + TE_10_Year2(j, New_Car_Type + 12) / 5 + TE_10_Year2(j, New_Car_Type + 18) / 5
+                        Year_1_Start(j, NC_Counter) = TE_10_Year1(j, Period_Col) / 5 + TE_10_Year1(j, Period_Col + 6) / 5 + TE_10_Year1(j, Period_Col + 12) / 5 + TE_10_Year1(j, Period_Col + 18) / 5
+                        Year_2_End(j, NC_Counter) = TE_10_Year2(j, Period_Col) / 5 + TE_10_Year2(j, Period_Col + 6) / 5 + TE_10_Year2(j, Period_Col + 12) / 5 + TE_10_Year2(j, Period_Col + 18) / 5
 
 
                     Next
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -703,28 +703,28 @@ Partial Public Class STEP_V1
 
                 NC_Counter = 13
                 START_STOP = 6
-                TIMER = 36
+                Block_Width = 36
                 ID = 0
                 ' The non-HO pass restarts at the AM column with ID 0, just like the HO pass.
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 109
 
                     For j = 0 To 711
 
-                        Year_1_Start(j, NC_Counter) = NonHO_Year1(j, New_Car_Type) / 5 + NonHO_Year1(j, New_Car_Type + 6) / 5 + NonHO_Year1(j, New_Car_Type + 12) / 5 + NonHO_Year1(j, New_Car_Type + 18) / 5
-                        Year_2_End(j, NC_Counter) = NonHO_Year2(j, New_Car_Type) / 5 + NonHO_Year2(j, New_Car_Type + 6) / 5 + NonHO_Year2(j, New_Car_Type + 12) / 5 + NonHO_Year2(j, New_Car_Type + 18) / 5
+                        Year_1_Start(j, NC_Counter) = NonHO_Year1(j, Period_Col) / 5 + NonHO_Year1(j, Period_Col + 6) / 5 + NonHO_Year1(j, Period_Col + 12) / 5 + NonHO_Year1(j, Period_Col + 18) / 5
+                        Year_2_End(j, NC_Counter) = NonHO_Year2(j, Period_Col) / 5 + NonHO_Year2(j, Period_Col + 6) / 5 + NonHO_Year2(j, Period_Col + 12) / 5 + NonHO_Year2(j, Period_Col + 18) / 5
                     Next
 
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -743,14 +743,14 @@ Partial Public Class STEP_V1
                 Dim START_STOP As Integer
                 START_STOP = 6
 
-                Dim TIMER As Integer
-                TIMER = 36
+                Dim Block_Width As Integer
+                Block_Width = 36
 
                 Dim ID As Integer
 
                 ID = 0
 
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 108
 
@@ -759,18 +759,18 @@ Partial Public Class STEP_V1
                         ' All six periods are added and divided by 7. Example: weekday periods
                         ' totalling 500 plus Saturday 120 and Sunday 80 give 700 / 7 = 100. The
                         ' highest column read is 252 + 5 + 30 = 287, the last purpose column.
-                        Year_1_Start(j, NC_Counter) = (TE_10_Year1(j, New_Car_Type) + TE_10_Year1(j, New_Car_Type + 6) + TE_10_Year1(j, New_Car_Type + 12) + TE_10_Year1(j, New_Car_Type + 18) + TE_10_Year1(j, New_Car_Type + 24) + TE_10_Year1(j, New_Car_Type + 30)) / 7
-                        Year_2_End(j, NC_Counter) = (TE_10_Year2(j, New_Car_Type) + TE_10_Year2(j, New_Car_Type + 6) + TE_10_Year2(j, New_Car_Type + 12) + TE_10_Year2(j, New_Car_Type + 18) + TE_10_Year2(j, New_Car_Type + 24) + TE_10_Year2(j, New_Car_Type + 30)) / 7
+                        Year_1_Start(j, NC_Counter) = (TE_10_Year1(j, Period_Col) + TE_10_Year1(j, Period_Col + 6) + TE_10_Year1(j, Period_Col + 12) + TE_10_Year1(j, Period_Col + 18) + TE_10_Year1(j, Period_Col + 24) + TE_10_Year1(j, Period_Col + 30)) / 7
+                        Year_2_End(j, NC_Counter) = (TE_10_Year2(j, Period_Col) + TE_10_Year2(j, Period_Col + 6) + TE_10_Year2(j, Period_Col + 12) + TE_10_Year2(j, Period_Col + 18) + TE_10_Year2(j, Period_Col + 24) + TE_10_Year2(j, Period_Col + 30)) / 7
                     Next
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -785,25 +785,25 @@ Partial Public Class STEP_V1
 
                 NC_Counter = 13
                 START_STOP = 6
-                TIMER = 36
+                Block_Width = 36
                 ID = 0
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 109
 
                     For j = 0 To 711
-                        Year_1_Start(j, NC_Counter) = (NonHO_Year1(j, New_Car_Type) + NonHO_Year1(j, New_Car_Type + 6) + NonHO_Year1(j, New_Car_Type + 12) + NonHO_Year1(j, New_Car_Type + 18) + NonHO_Year1(j, New_Car_Type + 24) + NonHO_Year1(j, New_Car_Type + 30)) / 7
-                        Year_2_End(j, NC_Counter) = (NonHO_Year2(j, New_Car_Type) + NonHO_Year2(j, New_Car_Type + 6) + NonHO_Year2(j, New_Car_Type + 12) + NonHO_Year2(j, New_Car_Type + 18) + NonHO_Year2(j, New_Car_Type + 24) + NonHO_Year2(j, New_Car_Type + 30)) / 7
+                        Year_1_Start(j, NC_Counter) = (NonHO_Year1(j, Period_Col) + NonHO_Year1(j, Period_Col + 6) + NonHO_Year1(j, Period_Col + 12) + NonHO_Year1(j, Period_Col + 18) + NonHO_Year1(j, Period_Col + 24) + NonHO_Year1(j, Period_Col + 30)) / 7
+                        Year_2_End(j, NC_Counter) = (NonHO_Year2(j, Period_Col) + NonHO_Year2(j, Period_Col + 6) + NonHO_Year2(j, Period_Col + 12) + NonHO_Year2(j, Period_Col + 18) + NonHO_Year2(j, Period_Col + 24) + NonHO_Year2(j, Period_Col + 30)) / 7
                     Next
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -818,8 +818,8 @@ Partial Public Class STEP_V1
 
             NC_Counter = 12
 
-            Dim TIMER As Integer
-            TIMER = 36
+            Dim Block_Width As Integer
+            Block_Width = 36
 
             Dim ID As Integer
 
@@ -831,19 +831,19 @@ Partial Public Class STEP_V1
 
                     ' A single weekday period is divided by 5, the same divisor the average
                     ' weekday uses. Saturday and Sunday above are copied without dividing.
-                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, New_Car_Type) / 5
-                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, New_Car_Type) / 5
+                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, Period_Col) / 5
+                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, Period_Col) / 5
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -855,40 +855,40 @@ Partial Public Class STEP_V1
             'This is to collect the non-HO sections which have a 13th column
 
             If AM.Checked = True Then
-                ' The HO loop left New_Car_Type past the last block, so it is set back to the
+                ' The HO loop left Period_Col past the last block, so it is set back to the
                 ' period start before the non-HO pass.
-                New_Car_Type = 0
+                Period_Col = 0
 
             ElseIf IP.Checked = True Then
-                New_Car_Type = 6
+                Period_Col = 6
             ElseIf PM.Checked = True Then
-                New_Car_Type = 12
+                Period_Col = 12
             ElseIf OFFPEAK.Checked = True Then
-                New_Car_Type = 18
+                Period_Col = 18
 
             End If
 
             NC_Counter = 13
-            TIMER = 36
+            Block_Width = 36
             ID = 0
 
             While NC_Counter <> 109
 
                 For j = 0 To 711
 
-                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, New_Car_Type) / 5
-                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, New_Car_Type) / 5
+                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, Period_Col) / 5
+                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, Period_Col) / 5
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -2205,7 +2205,7 @@ Partial Public Class STEP_V1
             xlsht4.Range("A3").Value = "Initial Scenario: Interpolated from " + Int_Year_1_L.Text + " & " + Int_Year_1_U.Text
 
         Else
-            xlsht4.Range("A2").Value = "Initial Year: " + CStr(ar)
+            xlsht4.Range("A2").Value = "Initial Year: " + CStr(Year1)
             xlsht4.Range("A3").Value = "Initial Scenario: " + ComboBox3.Text
         End If
 
@@ -2261,7 +2261,7 @@ Partial Public Class STEP_V1
             xlsht5.Range("A2").Value = "Comparison Year: " + Int_Year_2.Text
             xlsht5.Range("A3").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
-            xlsht5.Range("A2").Value = "Comparison Year: " + CStr(as1)
+            xlsht5.Range("A2").Value = "Comparison Year: " + CStr(Year2)
             xlsht5.Range("A3").Value = "Comparison Scenario: " + ComboBox4.Text
         End If
 
@@ -2332,9 +2332,9 @@ Partial Public Class STEP_V1
             xlsht6.Range("A4").Value = "Comparison Year: " + Int_Year_2.Text
             xlsht6.Range("A5").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
-            xlsht6.Range("A2").Value = "Initial Year: " + CStr(ar)
+            xlsht6.Range("A2").Value = "Initial Year: " + CStr(Year1)
             xlsht6.Range("A3").Value = "Initial Scenario: " + ComboBox3.Text
-            xlsht6.Range("A4").Value = "Comparison Year: " + CStr(as1)
+            xlsht6.Range("A4").Value = "Comparison Year: " + CStr(Year2)
             xlsht6.Range("A5").Value = "Comparison Scenario: " + ComboBox4.Text
         End If
         xlsht6.Range("a8").Value = "Selection"
@@ -2371,7 +2371,7 @@ Partial Public Class STEP_V1
         xlsht6.Range("c9").Resize(countarea, numout).Value = Forecast_Diff2
 
 
-        ReDim Total_Benefit2(0 To 750, 0 To 126)
+        ReDim Growth_Factors(0 To 750, 0 To 126)
 
         For RR = 0 To countarea
 
@@ -2380,9 +2380,9 @@ Partial Public Class STEP_V1
                 ' gets 0 instead of a division. Example: 1,200 over 1,000 gives 1.200 in the
                 ' #,##0.000 format.
                 If Process1(RR, II) = 0 Then
-                    Total_Benefit2(RR, II) = 0
+                    Growth_Factors(RR, II) = 0
                 Else
-                    Total_Benefit2(RR, II) = Process2(RR, II) / Process1(RR, II)
+                    Growth_Factors(RR, II) = Process2(RR, II) / Process1(RR, II)
                 End If
 
             Next
@@ -2409,9 +2409,9 @@ Partial Public Class STEP_V1
             xlsht7.Range("A4").Value = "Comparison Year: " + Int_Year_2.Text
             xlsht7.Range("A5").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
-            xlsht7.Range("A2").Value = "Initial Year: " + CStr(ar)
+            xlsht7.Range("A2").Value = "Initial Year: " + CStr(Year1)
             xlsht7.Range("A3").Value = "Initial Scenario: " + ComboBox3.Text
-            xlsht7.Range("A4").Value = "Comparison Year: " + CStr(as1)
+            xlsht7.Range("A4").Value = "Comparison Year: " + CStr(Year2)
             xlsht7.Range("A5").Value = "Comparison Scenario: " + ComboBox4.Text
         End If
         xlsht7.Range("a8").Value = "Selection"
@@ -2446,7 +2446,7 @@ Partial Public Class STEP_V1
         xlsht7.Range("c7").Resize(1, numout).Value = CarHM
         xlsht7.Range("c8").Resize(1, numout).Value = PTHM
 
-        xlsht7.Range("c9").Resize(countarea, numout).Value = Total_Benefit2
+        xlsht7.Range("c9").Resize(countarea, numout).Value = Growth_Factors
 
         ' With two datasets, both dataset names go into the A1 credit line of all four sheets.
         If Datasets = 2 Then
@@ -2561,13 +2561,13 @@ Partial Public Class STEP_V1
 
         'This sub takes the tripend splits by purpose, time period and mode and writes the productions and attractions of the chosen time period
 
-        Dim base_time As Integer = 1
+        Dim interyr As Integer = 1
 
         Dim TIME As Integer
         Dim temp_counter As Integer
 
         Dim Forecast_Diff2(,) As Double
-        Dim Total_Benefit2(,) As Double
+        Dim Growth_Factors(,) As Double
         Dim Process1(,) As Double
         Dim Process2(,) As Double
 
@@ -2577,8 +2577,8 @@ Partial Public Class STEP_V1
         Dim KK As Integer
 
         'Scenario years and codes of the initial and comparison model
-        Dim ar As Integer
-        Dim as1 As Integer
+        Dim Year1 As Integer
+        Dim Year2 As Integer
         Dim Year1_Scen As Integer
         Dim Year2_Scen As Integer
 
@@ -2629,11 +2629,11 @@ Partial Public Class STEP_V1
 
         Do
 
-            ' Without interpolation this loop body runs once. With interpolation, base_time
+            ' Without interpolation this loop body runs once. With interpolation, interyr
             ' becomes 2 after the lower-year pass and 3 after the upper-year pass.
             If Interpolate = False Then
-                ar = CInt(ComboBox1.Text)
-                as1 = CInt(ComboBox2.Text)
+                Year1 = CInt(ComboBox1.Text)
+                Year2 = CInt(ComboBox2.Text)
                 ' With Datasets other than 1, the comparison code comes from scenario2.
                 For KK = 0 To code - 1
                     If ComboBox3.Text = scenario(KK, 0) Then
@@ -2651,21 +2651,21 @@ Partial Public Class STEP_V1
                 ' scenario column 1 supplies the scenario code and column 2 the model year, from
                 ' the lower labels on the first pass and the upper labels on the second.
                 For KK = 0 To code - 1
-                    If base_time = 1 And Int_Year_1_L.Text = scenario(KK, 0) Then
+                    If interyr = 1 And Int_Year_1_L.Text = scenario(KK, 0) Then
                         Year1_Scen = CInt(scenario(KK, 1))
-                        ar = CInt(scenario(KK, 2))
+                        Year1 = CInt(scenario(KK, 2))
                     End If
-                    If base_time = 1 And Int_Year_2_L.Text = scenario(KK, 0) Then
+                    If interyr = 1 And Int_Year_2_L.Text = scenario(KK, 0) Then
                         Year2_Scen = CInt(scenario(KK, 1))
-                        as1 = CInt(scenario(KK, 2))
+                        Year2 = CInt(scenario(KK, 2))
                     End If
-                    If base_time = 2 And Int_Year_1_U.Text = scenario(KK, 0) Then
+                    If interyr = 2 And Int_Year_1_U.Text = scenario(KK, 0) Then
                         Year1_Scen = CInt(scenario(KK, 1))
-                        ar = CInt(scenario(KK, 2))
+                        Year1 = CInt(scenario(KK, 2))
                     End If
-                    If base_time = 2 And Int_Year_2_U.Text = scenario(KK, 0) Then
+                    If interyr = 2 And Int_Year_2_U.Text = scenario(KK, 0) Then
                         Year2_Scen = CInt(scenario(KK, 1))
-                        as1 = CInt(scenario(KK, 2))
+                        Year2 = CInt(scenario(KK, 2))
                     End If
                 Next
             End If
@@ -2678,7 +2678,7 @@ Partial Public Class STEP_V1
             For KK = 0 To countk
                 ' Only splitdata blocks whose row 0 carries this year (column 4) and scenario code
                 ' (column 5) are used. Columns 14 to 101 hold the 88 FF entries.
-                If splitdata(KK, 0, 4) = ar And splitdata(KK, 0, 5) = Year1_Scen Then
+                If splitdata(KK, 0, 4) = Year1 And splitdata(KK, 0, 5) = Year1_Scen Then
                     For PURP = 0 To 7
                         For FF = 0 To 87
                             For H = 0 To 711
@@ -2691,7 +2691,7 @@ Partial Public Class STEP_V1
 
             'base year tripends by purpose and time period
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = ar And splitdata(KK, 0, 5) = Year1_Scen Then
+                If splitdata(KK, 0, 4) = Year1 And splitdata(KK, 0, 5) = Year1_Scen Then
                     For H = 0 To 711
                         For PURP = 0 To 7
                             For FF = 0 To 87
@@ -2712,7 +2712,7 @@ Partial Public Class STEP_V1
 
             'comparison year purpose totals
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = as1 And splitdata(KK, 0, 5) = Year2_Scen Then
+                If splitdata(KK, 0, 4) = Year2 And splitdata(KK, 0, 5) = Year2_Scen Then
                     For PURP = 0 To 7
                         For FF = 0 To 87
                             For H = 0 To 711
@@ -2725,7 +2725,7 @@ Partial Public Class STEP_V1
 
             'comparison year tripends by purpose and time period
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = as1 And splitdata(KK, 0, 5) = Year2_Scen Then
+                If splitdata(KK, 0, 4) = Year2 And splitdata(KK, 0, 5) = Year2_Scen Then
                     For H = 0 To 711
                         For PURP = 0 To 7
                             For FF = 0 To 87
@@ -2745,7 +2745,7 @@ Partial Public Class STEP_V1
 
             'attraction based purpose totals for the base year
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = ar And splitdata(KK, 0, 5) = Year1_Scen Then
+                If splitdata(KK, 0, 4) = Year1 And splitdata(KK, 0, 5) = Year1_Scen Then
                     For H = 0 To 711
                         ' Each purpose's attraction-based value is a fixed combination of
                         ' splitdata columns 6 and 8 to 13, each weighted by its ATTfactor entry.
@@ -2771,7 +2771,7 @@ Partial Public Class STEP_V1
 
             'attraction based purpose totals for the comparison year
             For KK = 0 To countk
-                If splitdata(KK, 0, 4) = as1 And splitdata(KK, 0, 5) = Year2_Scen Then
+                If splitdata(KK, 0, 4) = Year2 And splitdata(KK, 0, 5) = Year2_Scen Then
                     For H = 0 To 711
                         Year_2_Adj(H, 0) = splitdata(KK, H, 6) * ATTfactor(0, 0)
                         sum_Year2_TE(0, 0) = sum_Year2_TE(0, 0) + Year_2_Adj(H, 0)
@@ -2844,16 +2844,16 @@ Partial Public Class STEP_V1
                     For CC = 0 To 287
                         ' Slots 0 to 3 receive the lower-year pass and slots 4 to 7 the upper-year
                         ' pass: initial HO, initial non-HO, comparison HO, comparison non-HO.
-                        Intermatrix((base_time - 1) * 4 + 0, H, CC) = TE_10_Year1(H, CC)
-                        Intermatrix((base_time - 1) * 4 + 1, H, CC) = NonHO_Year1(H, CC)
-                        Intermatrix((base_time - 1) * 4 + 2, H, CC) = TE_10_Year2(H, CC)
-                        Intermatrix((base_time - 1) * 4 + 3, H, CC) = NonHO_Year2(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 0, H, CC) = TE_10_Year1(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 1, H, CC) = NonHO_Year1(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 2, H, CC) = TE_10_Year2(H, CC)
+                        Intermatrix((interyr - 1) * 4 + 3, H, CC) = NonHO_Year2(H, CC)
                     Next
                 Next
-                base_time = base_time + 1
+                interyr = interyr + 1
             End If
 
-        Loop While base_time = 2
+        Loop While interyr = 2
 
         'interpolate between the lower and upper model years
         If Interpolate = True Then
@@ -2878,7 +2878,7 @@ Partial Public Class STEP_V1
         ReDim Process1(0 To 750, 0 To 126)
         ReDim Process2(0 To 750, 0 To 126)
 
-        Dim New_Car_Type As Integer
+        Dim Period_Col As Integer
 
         Dim NC_Counter As Integer
 
@@ -2887,33 +2887,33 @@ Partial Public Class STEP_V1
 
         Dim PT_Type As String = "AM (0700-0959)"
 
-        ' New_Car_Type is the period's first column within each 36-column purpose block: AM 0, IP
+        ' Period_Col is the period's first column within each 36-column purpose block: AM 0, IP
         ' 6, PM 12, early/late 18, Saturday 24, Sunday 30. TIME is one past its last column. If no
         ' period box is checked, the AM period is taken, as its label says.
         TIME = 6
         If AM.Checked = True Then
-            New_Car_Type = 0
+            Period_Col = 0
             TIME = 6
             PT_Type = "AM (0700-0959)"
 
         ElseIf IP.Checked = True Then
-            New_Car_Type = 6
+            Period_Col = 6
             TIME = 12
             PT_Type = "IP (1000-1559)"
         ElseIf PM.Checked = True Then
-            New_Car_Type = 12
+            Period_Col = 12
             TIME = 18
             PT_Type = "PM (1600-1859)"
         ElseIf OFFPEAK.Checked = True Then
-            New_Car_Type = 18
+            Period_Col = 18
             TIME = 24
             PT_Type = "Early/Late (0000-0659 & 1900-2359)"
         ElseIf SAT.Checked = True Then
-            New_Car_Type = 24
+            Period_Col = 24
             TIME = 30
             PT_Type = "Saturday (All day)"
         ElseIf SUN.Checked = True Then
-            New_Car_Type = 30
+            Period_Col = 30
             TIME = 36
             PT_Type = "Sunday (All day)"
         End If
@@ -2924,15 +2924,15 @@ Partial Public Class STEP_V1
 
 
             If SAT.Checked = True Then
-                New_Car_Type = 24
+                Period_Col = 24
             ElseIf SUN.Checked = True Then
-                New_Car_Type = 30
+                Period_Col = 30
             End If
 
             NC_Counter = 12
 
-            Dim TIMER As Integer
-            TIMER = 36
+            Dim Block_Width As Integer
+            Block_Width = 36
 
             Dim ID As Integer
 
@@ -2946,19 +2946,19 @@ Partial Public Class STEP_V1
 
                 For j = 0 To 711
 
-                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, New_Car_Type)
-                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, New_Car_Type)
+                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, Period_Col)
+                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, Period_Col)
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -2970,15 +2970,15 @@ Partial Public Class STEP_V1
             'This is to collect the non-HO sections which have a 13th column
 
             If SAT.Checked = True Then
-                ' The HO loop left New_Car_Type past the last block, so it is set back to the
+                ' The HO loop left Period_Col past the last block, so it is set back to the
                 ' period start before the non-HO pass.
-                New_Car_Type = 24
+                Period_Col = 24
             ElseIf SUN.Checked = True Then
-                New_Car_Type = 30
+                Period_Col = 30
             End If
 
             NC_Counter = 13
-            TIMER = 36
+            Block_Width = 36
             ID = 0
 
             ' Non-HO values go to the odd columns 13 to 107, interleaved with the HO columns
@@ -2987,19 +2987,19 @@ Partial Public Class STEP_V1
 
                 For j = 0 To 711
 
-                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, New_Car_Type)
-                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, New_Car_Type)
+                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, Period_Col)
+                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, Period_Col)
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -3021,14 +3021,14 @@ Partial Public Class STEP_V1
                 Dim START_STOP As Integer
                 START_STOP = 6
 
-                Dim TIMER As Integer
-                TIMER = 36
+                Dim Block_Width As Integer
+                Block_Width = 36
 
                 Dim ID As Integer
 
                 ID = 0
 
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 108
 
@@ -3038,20 +3038,20 @@ Partial Public Class STEP_V1
                         ' are added and divided by 5. Example: 100, 200, 150 and 50 give 500 / 5 =
                         ' 100. The highest column read is 252 + 5 + 18 = 275, inside the 288
                         ' purpose columns.
-                        Year_1_Start(j, NC_Counter) = TE_10_Year1(j, New_Car_Type) / 5 + TE_10_Year1(j, New_Car_Type + 6) / 5 + TE_10_Year1(j, New_Car_Type + 12) / 5 + TE_10_Year1(j, New_Car_Type + 18) / 5
-                        Year_2_End(j, NC_Counter) = TE_10_Year2(j, New_Car_Type) / 5 + TE_10_Year2(j, New_Car_Type + 6) / 5 + TE_10_Year2(j, New_Car_Type + 12) / 5 + TE_10_Year2(j, New_Car_Type + 18) / 5
+                        Year_1_Start(j, NC_Counter) = TE_10_Year1(j, Period_Col) / 5 + TE_10_Year1(j, Period_Col + 6) / 5 + TE_10_Year1(j, Period_Col + 12) / 5 + TE_10_Year1(j, Period_Col + 18) / 5
+                        Year_2_End(j, NC_Counter) = TE_10_Year2(j, Period_Col) / 5 + TE_10_Year2(j, Period_Col + 6) / 5 + TE_10_Year2(j, Period_Col + 12) / 5 + TE_10_Year2(j, Period_Col + 18) / 5
 
 
                     Next
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -3066,28 +3066,28 @@ Partial Public Class STEP_V1
 
                 NC_Counter = 13
                 START_STOP = 6
-                TIMER = 36
+                Block_Width = 36
                 ID = 0
                 ' The non-HO pass restarts at the AM column with ID 0, just like the HO pass.
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 109
 
                     For j = 0 To 711
 
-                        Year_1_Start(j, NC_Counter) = NonHO_Year1(j, New_Car_Type) / 5 + NonHO_Year1(j, New_Car_Type + 6) / 5 + NonHO_Year1(j, New_Car_Type + 12) / 5 + NonHO_Year1(j, New_Car_Type + 18) / 5
-                        Year_2_End(j, NC_Counter) = NonHO_Year2(j, New_Car_Type) / 5 + NonHO_Year2(j, New_Car_Type + 6) / 5 + NonHO_Year2(j, New_Car_Type + 12) / 5 + NonHO_Year2(j, New_Car_Type + 18) / 5
+                        Year_1_Start(j, NC_Counter) = NonHO_Year1(j, Period_Col) / 5 + NonHO_Year1(j, Period_Col + 6) / 5 + NonHO_Year1(j, Period_Col + 12) / 5 + NonHO_Year1(j, Period_Col + 18) / 5
+                        Year_2_End(j, NC_Counter) = NonHO_Year2(j, Period_Col) / 5 + NonHO_Year2(j, Period_Col + 6) / 5 + NonHO_Year2(j, Period_Col + 12) / 5 + NonHO_Year2(j, Period_Col + 18) / 5
                     Next
 
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -3106,14 +3106,14 @@ Partial Public Class STEP_V1
                 Dim START_STOP As Integer
                 START_STOP = 6
 
-                Dim TIMER As Integer
-                TIMER = 36
+                Dim Block_Width As Integer
+                Block_Width = 36
 
                 Dim ID As Integer
 
                 ID = 0
 
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 108
 
@@ -3122,18 +3122,18 @@ Partial Public Class STEP_V1
                         ' All six periods are added and divided by 7. Example: weekday periods
                         ' totalling 500 plus Saturday 120 and Sunday 80 give 700 / 7 = 100. The
                         ' highest column read is 252 + 5 + 30 = 287, the last purpose column.
-                        Year_1_Start(j, NC_Counter) = (TE_10_Year1(j, New_Car_Type) + TE_10_Year1(j, New_Car_Type + 6) + TE_10_Year1(j, New_Car_Type + 12) + TE_10_Year1(j, New_Car_Type + 18) + TE_10_Year1(j, New_Car_Type + 24) + TE_10_Year1(j, New_Car_Type + 30)) / 7
-                        Year_2_End(j, NC_Counter) = (TE_10_Year2(j, New_Car_Type) + TE_10_Year2(j, New_Car_Type + 6) + TE_10_Year2(j, New_Car_Type + 12) + TE_10_Year2(j, New_Car_Type + 18) + TE_10_Year2(j, New_Car_Type + 24) + TE_10_Year2(j, New_Car_Type + 30)) / 7
+                        Year_1_Start(j, NC_Counter) = (TE_10_Year1(j, Period_Col) + TE_10_Year1(j, Period_Col + 6) + TE_10_Year1(j, Period_Col + 12) + TE_10_Year1(j, Period_Col + 18) + TE_10_Year1(j, Period_Col + 24) + TE_10_Year1(j, Period_Col + 30)) / 7
+                        Year_2_End(j, NC_Counter) = (TE_10_Year2(j, Period_Col) + TE_10_Year2(j, Period_Col + 6) + TE_10_Year2(j, Period_Col + 12) + TE_10_Year2(j, Period_Col + 18) + TE_10_Year2(j, Period_Col + 24) + TE_10_Year2(j, Period_Col + 30)) / 7
                     Next
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -3148,25 +3148,25 @@ Partial Public Class STEP_V1
 
                 NC_Counter = 13
                 START_STOP = 6
-                TIMER = 36
+                Block_Width = 36
                 ID = 0
-                New_Car_Type = 0
+                Period_Col = 0
 
                 While NC_Counter <> 109
 
                     For j = 0 To 711
-                        Year_1_Start(j, NC_Counter) = (NonHO_Year1(j, New_Car_Type) + NonHO_Year1(j, New_Car_Type + 6) + NonHO_Year1(j, New_Car_Type + 12) + NonHO_Year1(j, New_Car_Type + 18) + NonHO_Year1(j, New_Car_Type + 24) + NonHO_Year1(j, New_Car_Type + 30)) / 7
-                        Year_2_End(j, NC_Counter) = (NonHO_Year2(j, New_Car_Type) + NonHO_Year2(j, New_Car_Type + 6) + NonHO_Year2(j, New_Car_Type + 12) + NonHO_Year2(j, New_Car_Type + 18) + NonHO_Year2(j, New_Car_Type + 24) + NonHO_Year2(j, New_Car_Type + 30)) / 7
+                        Year_1_Start(j, NC_Counter) = (NonHO_Year1(j, Period_Col) + NonHO_Year1(j, Period_Col + 6) + NonHO_Year1(j, Period_Col + 12) + NonHO_Year1(j, Period_Col + 18) + NonHO_Year1(j, Period_Col + 24) + NonHO_Year1(j, Period_Col + 30)) / 7
+                        Year_2_End(j, NC_Counter) = (NonHO_Year2(j, Period_Col) + NonHO_Year2(j, Period_Col + 6) + NonHO_Year2(j, Period_Col + 12) + NonHO_Year2(j, Period_Col + 18) + NonHO_Year2(j, Period_Col + 24) + NonHO_Year2(j, Period_Col + 30)) / 7
                     Next
                     NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                    New_Car_Type = New_Car_Type + 1
+                    Period_Col = Period_Col + 1
 
 
                     'checks the time and switches to the next TOD row in the tripend array
 
-                    If New_Car_Type = START_STOP Or New_Car_Type = (START_STOP + TIMER * ID) Then
+                    If Period_Col = START_STOP Or Period_Col = (START_STOP + Block_Width * ID) Then
 
-                        New_Car_Type = New_Car_Type + 30
+                        Period_Col = Period_Col + 30
 
                         ID = ID + 1
 
@@ -3181,8 +3181,8 @@ Partial Public Class STEP_V1
 
             NC_Counter = 12
 
-            Dim TIMER As Integer
-            TIMER = 36
+            Dim Block_Width As Integer
+            Block_Width = 36
 
             Dim ID As Integer
 
@@ -3194,19 +3194,19 @@ Partial Public Class STEP_V1
 
                     ' A single weekday period is divided by 5, the same divisor the average
                     ' weekday uses. Saturday and Sunday above are copied without dividing.
-                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, New_Car_Type) / 5
-                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, New_Car_Type) / 5
+                    Year_1_Start(j, NC_Counter) = TE_10_Year1(j, Period_Col) / 5
+                    Year_2_End(j, NC_Counter) = TE_10_Year2(j, Period_Col) / 5
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -3218,40 +3218,40 @@ Partial Public Class STEP_V1
             'This is to collect the non-HO sections which have a 13th column
 
             If AM.Checked = True Then
-                ' The HO loop left New_Car_Type past the last block, so it is set back to the
+                ' The HO loop left Period_Col past the last block, so it is set back to the
                 ' period start before the non-HO pass.
-                New_Car_Type = 0
+                Period_Col = 0
 
             ElseIf IP.Checked = True Then
-                New_Car_Type = 6
+                Period_Col = 6
             ElseIf PM.Checked = True Then
-                New_Car_Type = 12
+                Period_Col = 12
             ElseIf OFFPEAK.Checked = True Then
-                New_Car_Type = 18
+                Period_Col = 18
 
             End If
 
             NC_Counter = 13
-            TIMER = 36
+            Block_Width = 36
             ID = 0
 
             While NC_Counter <> 109
 
                 For j = 0 To 711
 
-                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, New_Car_Type) / 5
-                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, New_Car_Type) / 5
+                    Year_1_Start(j, NC_Counter) = NonHO_Year1(j, Period_Col) / 5
+                    Year_2_End(j, NC_Counter) = NonHO_Year2(j, Period_Col) / 5
 
                 Next
                 NC_Counter = NC_Counter + 2  'adds another row for Non HO Tripends
-                New_Car_Type = New_Car_Type + 1
+                Period_Col = Period_Col + 1
 
 
                 'checks the time and switches to the next TOD row in the tripend array
 
-                If New_Car_Type = TIME Or New_Car_Type = (TIME + TIMER * ID) Then
+                If Period_Col = TIME Or Period_Col = (TIME + Block_Width * ID) Then
 
-                    New_Car_Type = New_Car_Type + 30
+                    Period_Col = Period_Col + 30
 
                     ID = ID + 1
 
@@ -4177,7 +4177,7 @@ Partial Public Class STEP_V1
             xlsht4.Range("A3").Value = "Initial Scenario: Interpolated from " + Int_Year_1_L.Text + " & " + Int_Year_1_U.Text
 
         Else
-            xlsht4.Range("A2").Value = "Initial Year: " + CStr(ar)
+            xlsht4.Range("A2").Value = "Initial Year: " + CStr(Year1)
             xlsht4.Range("A3").Value = "Initial Scenario: " + ComboBox3.Text
         End If
 
@@ -4233,7 +4233,7 @@ Partial Public Class STEP_V1
             xlsht5.Range("A2").Value = "Comparison Year: " + Int_Year_2.Text
             xlsht5.Range("A3").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
-            xlsht5.Range("A2").Value = "Comparison Year: " + CStr(as1)
+            xlsht5.Range("A2").Value = "Comparison Year: " + CStr(Year2)
             xlsht5.Range("A3").Value = "Comparison Scenario: " + ComboBox4.Text
         End If
 
@@ -4304,9 +4304,9 @@ Partial Public Class STEP_V1
             xlsht6.Range("A4").Value = "Comparison Year: " + Int_Year_2.Text
             xlsht6.Range("A5").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
-            xlsht6.Range("A2").Value = "Initial Year: " + CStr(ar)
+            xlsht6.Range("A2").Value = "Initial Year: " + CStr(Year1)
             xlsht6.Range("A3").Value = "Initial Scenario: " + ComboBox3.Text
-            xlsht6.Range("A4").Value = "Comparison Year: " + CStr(as1)
+            xlsht6.Range("A4").Value = "Comparison Year: " + CStr(Year2)
             xlsht6.Range("A5").Value = "Comparison Scenario: " + ComboBox4.Text
         End If
         xlsht6.Range("a8").Value = "Selection"
@@ -4343,7 +4343,7 @@ Partial Public Class STEP_V1
         xlsht6.Range("c9").Resize(countarea, numout).Value = Forecast_Diff2
 
 
-        ReDim Total_Benefit2(0 To 750, 0 To 126)
+        ReDim Growth_Factors(0 To 750, 0 To 126)
 
         For RR = 0 To countarea
 
@@ -4352,9 +4352,9 @@ Partial Public Class STEP_V1
                 ' gets 0 instead of a division. Example: 1,200 over 1,000 gives 1.200 in the
                 ' #,##0.000 format.
                 If Process1(RR, II) = 0 Then
-                    Total_Benefit2(RR, II) = 0
+                    Growth_Factors(RR, II) = 0
                 Else
-                    Total_Benefit2(RR, II) = Process2(RR, II) / Process1(RR, II)
+                    Growth_Factors(RR, II) = Process2(RR, II) / Process1(RR, II)
                 End If
 
             Next
@@ -4381,9 +4381,9 @@ Partial Public Class STEP_V1
             xlsht7.Range("A4").Value = "Comparison Year: " + Int_Year_2.Text
             xlsht7.Range("A5").Value = "Comparison Scenario: Interpolated from " + Int_Year_2_L.Text + " & " + Int_Year_2_U.Text
         Else
-            xlsht7.Range("A2").Value = "Initial Year: " + CStr(ar)
+            xlsht7.Range("A2").Value = "Initial Year: " + CStr(Year1)
             xlsht7.Range("A3").Value = "Initial Scenario: " + ComboBox3.Text
-            xlsht7.Range("A4").Value = "Comparison Year: " + CStr(as1)
+            xlsht7.Range("A4").Value = "Comparison Year: " + CStr(Year2)
             xlsht7.Range("A5").Value = "Comparison Scenario: " + ComboBox4.Text
         End If
         xlsht7.Range("a8").Value = "Selection"
@@ -4418,7 +4418,7 @@ Partial Public Class STEP_V1
         xlsht7.Range("c7").Resize(1, numout).Value = ModeHM
         xlsht7.Range("c8").Resize(1, numout).Value = PTHM
 
-        xlsht7.Range("c9").Resize(countarea, numout).Value = Total_Benefit2
+        xlsht7.Range("c9").Resize(countarea, numout).Value = Growth_Factors
 
         ' With two datasets, both dataset names go into the A1 credit line of all four sheets.
         If Datasets = 2 Then
