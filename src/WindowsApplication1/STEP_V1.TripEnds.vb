@@ -2145,7 +2145,6 @@ Partial Public Class STEP_V1
                     Process2(Area_Counter, index1D) = Process2(Area_Counter, index1D) + Round_Num_CA * CInt((Year_2_Zone(707, index1D) / Round_Num_CA))
                 Next
                 Area_Counter = Area_Counter + 1
-                temp1 = lat1(0)
             ElseIf IsNumeric(lat1(0)) = True Then
                 ' A leading positive number selects one zone, counted from 1, so "5" reads zone
                 ' index 4. A number above 712 matches no zone but still takes a row, which stays
@@ -2226,15 +2225,15 @@ Partial Public Class STEP_V1
         For area = 0 To countarea - 1
             ' Area names go down column A from row 9. Column B takes the code list that matches
             ' the chosen selection type.
-            xlsht4.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht4.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
             If RadioButton5.Checked = True Then
-                xlsht4.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht4.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht4.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht4.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht4.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht4.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -2281,15 +2280,15 @@ Partial Public Class STEP_V1
         End If
 
         For area = 0 To countarea - 1
-            xlsht5.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht5.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
             If RadioButton5.Checked = True Then
-                xlsht5.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht5.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht5.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht5.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht5.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht5.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -2350,16 +2349,16 @@ Partial Public Class STEP_V1
         End If
 
         For area = 0 To countarea - 1
-            xlsht6.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht6.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
 
             If RadioButton5.Checked = True Then
-                xlsht6.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht6.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht6.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht6.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht6.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht6.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -2428,15 +2427,15 @@ Partial Public Class STEP_V1
         End If
 
         For area = 0 To countarea - 1
-            xlsht7.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht7.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
             If RadioButton5.Checked = True Then
-                xlsht7.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht7.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht7.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht7.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht7.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht7.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -4198,15 +4197,15 @@ Partial Public Class STEP_V1
         For area = 0 To countarea - 1
             ' Area names go down column A from row 9. Column B takes the code list that matches
             ' the chosen selection type.
-            xlsht4.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht4.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
             If RadioButton5.Checked = True Then
-                xlsht4.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht4.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht4.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht4.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht4.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht4.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -4253,15 +4252,15 @@ Partial Public Class STEP_V1
         End If
 
         For area = 0 To countarea - 1
-            xlsht5.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht5.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
             If RadioButton5.Checked = True Then
-                xlsht5.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht5.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht5.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht5.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht5.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht5.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -4322,16 +4321,16 @@ Partial Public Class STEP_V1
         End If
 
         For area = 0 To countarea - 1
-            xlsht6.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht6.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
 
             If RadioButton5.Checked = True Then
-                xlsht6.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht6.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht6.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht6.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht6.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht6.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next
@@ -4400,15 +4399,15 @@ Partial Public Class STEP_V1
         End If
 
         For area = 0 To countarea - 1
-            xlsht7.Range("a" & CStr(area + 9)).Value = AreaArray(area) 'put in an area name
+            xlsht7.Range("a" & area + 9).Value = AreaArray(area) 'put in an area name
             If RadioButton5.Checked = True Then
-                xlsht7.Range("b" & CStr(area + 9)).Value = LASelection(area) 'put in the LA code
+                xlsht7.Range("b" & area + 9).Value = LASelection(area) 'put in the LA code
             End If
             If RadioButton6.Checked = True Then
-                xlsht7.Range("b" & CStr(area + 9)).Value = RTPselection(area) 'put in the RTP code
+                xlsht7.Range("b" & area + 9).Value = RTPselection(area) 'put in the RTP code
             End If
             If RadioButton7.Checked = True Then
-                xlsht7.Range("b" & CStr(area + 9)).Value = SDPAselection(area) 'put in the SDPA code
+                xlsht7.Range("b" & area + 9).Value = SDPAselection(area) 'put in the SDPA code
             End If
 
         Next

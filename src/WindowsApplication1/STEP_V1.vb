@@ -101,7 +101,6 @@ Partial Public Class STEP_V1
     Dim User As String
     Dim Tripends(711, 300) As Double
     Dim temp As Double
-    Dim temp1 As String
     Dim BaseTE(711, 465) As Double
     Dim ForeTE(711, 465) As Double
     Dim First_Scen As Integer
