@@ -16,7 +16,6 @@ Partial Public Class STEP_V1
         ' hold the household groups and columns 9 to 11 hold the car-count totals.
         Dim Cars(715, 20) As Double
         Dim CarsComp(715, 20) As Double
-        Dim Interyear(715) As String
 
         ' interyr is declared before the label so it survives the GoTo; it counts interpolation
         ' passes.
@@ -181,8 +180,6 @@ Again:
                 Next col3
             Next row3
         End If
-
-Jump:
 
         Dim CarArea As String
         Dim areawords(100) As String
@@ -1054,7 +1051,7 @@ Jump:
         'This table differs from the one displayed on the data as it contains data for all areas within the user selection,
         'not just the ones selected by the user on the page.
 
-        Dim CarsMatrixComb(750, 10) As Double
+        Dim CarsMatrixDiff(750, 10) As Double
 
         For i = 0 To countarea
             For j = 0 To 10
@@ -1062,7 +1059,7 @@ Jump:
                 ' The difference is taken from the rounded area totals, so each difference is
                 ' itself a multiple of Round_Num_CO. The loop includes index countarea, which lies
                 ' outside the written range.
-                CarsMatrixComb(i, j) = CarsMatrixComp(i, j) - CarsMatrix(i, j)
+                CarsMatrixDiff(i, j) = CarsMatrixComp(i, j) - CarsMatrix(i, j)
 
             Next j
         Next i
@@ -1141,13 +1138,13 @@ Jump:
 
         Next i
 
-        oSheet4.Range("C8").Resize(countarea, 11).Value = CarsMatrixComb
+        oSheet4.Range("C8").Resize(countarea, 11).Value = CarsMatrixDiff
 
         'Add a sheet that has a table with info pulled back from the user defined area
         'This table differs from the one displayed on the data as it contains data for all areas within the user selection,
         'not just the ones selected by the user on the page.
 
-        Dim CarsMatPC(750, 10) As Double
+        Dim CarsMatrixGrowth(750, 10) As Double
 
         For i = 0 To countarea
             For j = 0 To 10
@@ -1155,10 +1152,10 @@ Jump:
                 ' zero. Example: 1200 initial and 1500 comparison gives 1.250 under the
                 ' three-decimal format.
                 If CarsMatrix(i, j) = 0 Then
-                    CarsMatPC(i, j) = 0
+                    CarsMatrixGrowth(i, j) = 0
 
                 Else
-                    CarsMatPC(i, j) = CarsMatrixComp(i, j) / CarsMatrix(i, j)
+                    CarsMatrixGrowth(i, j) = CarsMatrixComp(i, j) / CarsMatrix(i, j)
                 End If
 
             Next j
@@ -1264,7 +1261,7 @@ Jump:
 
         Next i
 
-        oSheet2.Range("C8").Resize(countarea, 11).Value = CarsMatPC
+        oSheet2.Range("C8").Resize(countarea, 11).Value = CarsMatrixGrowth
 
         ' Delete unwanted worksheets.
         Dim iSheet As Integer
