@@ -18,16 +18,15 @@ Partial Public Class STEP_V1
         Dim Matrix(715, 20) As Double
         Dim dMatrix(715, 20) As Double
 
-        Dim ildname(715) As String 'ild names
 
-        Dim i As Integer
-        i = 1 'Counts which dataset we are on for which we usually use two
+        Dim interyr As Integer
+        interyr = 1 'Counts the interpolation passes
 
-        Dim initialyear, comparisonyear, ch_L_Year, ch_U_Year As Integer
+        Dim initialyear, comparisonyear, Study, StudyComp As Integer
 
-        ' Without interpolation i never changes, so the body runs once. With interpolation i goes
-        ' 1, 2, 3 and the body runs twice: the first pass takes the lower scenarios, the second
-        ' the upper ones. The loop ends when i reaches 3.
+        ' Without interpolation interyr never changes, so the body runs once. With interpolation
+        ' interyr goes 1, 2, 3 and the body runs twice: the first pass takes the lower scenarios,
+        ' the second the upper ones. The loop ends when interyr reaches 3.
         Do
             If Interpolate = False Then
                 initialyear = CInt(ComboBox1.Text)
@@ -37,18 +36,18 @@ Partial Public Class STEP_V1
                 ' matches, the previous value is kept, which is 0 on first use.
                 For ch = 0 To (code - 1)
                     If ComboBox3.Text = (scenario(ch, 0)) Then
-                        ch_L_Year = (scenario(ch, 1))
+                        Study = (scenario(ch, 1))
                     End If
 
                     ' With one dataset both scenarios come from scenario. Otherwise the comparison
                     ' scenario comes from scenario2, which is scanned with the same count, code.
                     If Datasets = 1 Then
                         If ComboBox4.Text = (scenario(ch, 0)) Then
-                            ch_U_Year = (scenario(ch, 1))
+                            StudyComp = (scenario(ch, 1))
                         End If
                     Else
                         If ComboBox4.Text = (scenario2(ch, 0)) Then
-                            ch_U_Year = (scenario2(ch, 1))
+                            StudyComp = (scenario2(ch, 1))
                         End If
 
                     End If
@@ -61,23 +60,23 @@ Partial Public Class STEP_V1
                 ' supplies the year compared with splitdata column 4. An entry that fails to match
                 ' on pass 2 leaves the value from pass 1 in place.
                 For ch = 0 To (code - 1)
-                    If i = 1 And Int_Year_1_L.Text = (scenario(ch, 0)) Then
-                        ch_L_Year = (scenario(ch, 1))
+                    If interyr = 1 And Int_Year_1_L.Text = (scenario(ch, 0)) Then
+                        Study = (scenario(ch, 1))
                         initialyear = (scenario(ch, 2))
                     End If
 
-                    If i = 1 And Int_Year_2_L.Text = (scenario(ch, 0)) Then
-                        ch_U_Year = (scenario(ch, 1))
+                    If interyr = 1 And Int_Year_2_L.Text = (scenario(ch, 0)) Then
+                        StudyComp = (scenario(ch, 1))
                         comparisonyear = (scenario(ch, 2))
                     End If
 
-                    If i = 2 And Int_Year_1_U.Text = (scenario(ch, 0)) Then
-                        ch_L_Year = (scenario(ch, 1))
+                    If interyr = 2 And Int_Year_1_U.Text = (scenario(ch, 0)) Then
+                        Study = (scenario(ch, 1))
                         initialyear = (scenario(ch, 2))
                     End If
 
-                    If i = 2 And Int_Year_2_U.Text = (scenario(ch, 0)) Then
-                        ch_U_Year = (scenario(ch, 1))
+                    If interyr = 2 And Int_Year_2_U.Text = (scenario(ch, 0)) Then
+                        StudyComp = (scenario(ch, 1))
                         comparisonyear = (scenario(ch, 2))
                     End If
 
@@ -120,7 +119,7 @@ Partial Public Class STEP_V1
                     Val11i = Val11h + 1
                     Val11j = Val11i + 1
 
-                    If splitdata(ctnum, row, 4) = initialyear And splitdata(ctnum, row, 5) = ch_L_Year Then
+                    If splitdata(ctnum, row, 4) = initialyear And splitdata(ctnum, row, 5) = Study Then
                         ' Each pass reads one block of 11 consecutive splitdata columns. Val11
                         ' starts at 14 and steps by 11, so blocks start at 14, 25, 36, 47, 58, 69,
                         ' 80 and 91: eight blocks, the last ending at column 101. splitdata must
@@ -173,9 +172,9 @@ Partial Public Class STEP_V1
                     Val11j = Val11i + 1
 
                     ' A row only counts when both its year column (4) and its scenario column (5)
-                    ' match. If no scenario entry matched above, ch_U_Year still holds 0 on the
+                    ' match. If no scenario entry matched above, StudyComp still holds 0 on the
                     ' first pass, so only rows whose column 5 is 0 would be taken.
-                    If splitdata(ctnum, row, 4) = comparisonyear And splitdata(ctnum, row, 5) = ch_U_Year Then
+                    If splitdata(ctnum, row, 4) = comparisonyear And splitdata(ctnum, row, 5) = StudyComp Then
                         While (Val11 < 101)
 
                             dMatrix(row, 0) = splitdata(ctnum, row, 0)
@@ -216,18 +215,18 @@ Partial Public Class STEP_V1
                         ' Pass 1 stores into slots 0 (initial) and 2 (comparison); pass 2 stores
                         ' into slots 4 and 6. The blend after the loop pairs slot 0 with 4 and
                         ' slot 2 with 6, so these offsets must stay in step with it.
-                        Intermatrix(((i - 1) * 4) + 0, interprow, interpcol) = Matrix(interprow, interpcol)
-                        Intermatrix(((i - 1) * 4) + 2, interprow, interpcol) = dMatrix(interprow, interpcol)
+                        Intermatrix(((interyr - 1) * 4) + 0, interprow, interpcol) = Matrix(interprow, interpcol)
+                        Intermatrix(((interyr - 1) * 4) + 2, interprow, interpcol) = dMatrix(interprow, interpcol)
                     Next
                 Next
 
 
-                ' Raising i to 2 repeats the loop for the upper scenarios; raising it to 3 ends
-                ' the loop.
-                i = i + 1
+                ' Raising interyr to 2 repeats the loop for the upper scenarios; raising it to 3
+                ' ends the loop.
+                interyr = interyr + 1
             End If
 
-        Loop While i = 2
+        Loop While interyr = 2
 
         If Interpolate = True Then
             For interprow = 0 To 711
@@ -247,25 +246,23 @@ Partial Public Class STEP_V1
         Dim somearray(100) As String
         Dim vals(750, 14), dvals(750, 14) As Double
         Dim intvals As Integer = 0
-        Dim pAreaArray As String
+        Dim AreaName As String
 
         ' Builds one output row per entry of AreaArray, in the same order. intvals only advances
         ' when an entry matches a branch. So vals stays aligned with AreaArray, and with the
         ' labels written later at the same index, only if every entry is recognised. Names are
         ' compared as whole strings, so spelling and spacing must match exactly.
         For count3 = 0 To (countarea - 1)
-            pAreaArray = AreaArray(count3)
+            AreaName = AreaArray(count3)
 
             ' Only the first word is used, to recognise numbered entries in the last branch. Named
             ' areas are matched on the whole string.
-            somearray = pAreaArray.Split(" "c)
+            somearray = AreaName.Split(" "c)
 
             'Scotland
-            If pAreaArray = ("Scotland") Then
+            If AreaName = ("Scotland") Then
                 ' All 712 zone rows, 0 to 711, make up this total.
                 For j = 1 To 14
-                    ' i is reused here as a zone row index, since the pass count is no longer
-                    ' needed.
                     For i = 0 To 711
                         ' Each zone value is rounded to the nearest multiple of Round_Num_PD
                         ' before it is added, so an area total is a sum of rounded zones, not a
@@ -278,7 +275,7 @@ Partial Public Class STEP_V1
                 Next
                 intvals = intvals + 1
                 'Aberdeenshire
-            ElseIf pAreaArray = ("Aberdeenshire") Then
+            ElseIf AreaName = ("Aberdeenshire") Then
                 For j = 1 To 14
                     ' Zone rows are fixed positions, so these bounds only hold while splitdata
                     ' keeps the same row order for every dataset. Every bound must stay within 0
@@ -291,7 +288,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Angus
-            ElseIf pAreaArray = ("Angus") Then
+            ElseIf AreaName = ("Angus") Then
                 For j = 1 To 14
                     For i = 564 To 577
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -300,7 +297,7 @@ Partial Public Class STEP_V1
                 Next
                 intvals = intvals + 1
                 'Argyll And Bute
-            ElseIf pAreaArray = ("Argyll & Bute") Then
+            ElseIf AreaName = ("Argyll & Bute") Then
                 For j = 1 To 14
                     For i = 646 To 661
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -310,7 +307,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'City Of Aberdeen
-            ElseIf pAreaArray = ("City Of Aberdeen") Then
+            ElseIf AreaName = ("City Of Aberdeen") Then
                 For j = 1 To 14
                     For i = 608 To 633
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -324,7 +321,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'City Of Dundee
-            ElseIf pAreaArray = ("City Of Dundee") Then
+            ElseIf AreaName = ("City Of Dundee") Then
                 For j = 1 To 14
                     For i = 545 To 563
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -334,7 +331,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'City Of Edinburgh
-            ElseIf pAreaArray = ("City Of Edinburgh") Then
+            ElseIf AreaName = ("City Of Edinburgh") Then
                 For j = 1 To 14
                     For i = 60 To 117
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -347,7 +344,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'City Of Glasgow
-            ElseIf pAreaArray = ("City Of Glasgow") Then
+            ElseIf AreaName = ("City Of Glasgow") Then
                 For j = 1 To 14
                     For i = 244 To 321
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -357,7 +354,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Clackmannan
-            ElseIf pAreaArray = ("Clackmannan") Then
+            ElseIf AreaName = ("Clackmannan") Then
                 For j = 1 To 14
                     For i = 469 To 475
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -367,7 +364,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Dumfries And Galloway
-            ElseIf pAreaArray = ("Dumfries & Galloway") Then
+            ElseIf AreaName = ("Dumfries & Galloway") Then
                 For j = 1 To 14
                     For i = 0 To 20
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -377,7 +374,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'East Ayrshire
-            ElseIf pAreaArray = ("East Ayrshire") Then
+            ElseIf AreaName = ("East Ayrshire") Then
                 For j = 1 To 14
                     For i = 182 To 198
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -387,7 +384,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'East Dunbartonshire 
-            ElseIf pAreaArray = ("East Dunbartonshire") Then
+            ElseIf AreaName = ("East Dunbartonshire") Then
                 For j = 1 To 14
                     For i = 391 To 403
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -397,7 +394,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'East Lothian 
-            ElseIf pAreaArray = ("East Lothian") Then
+            ElseIf AreaName = ("East Lothian") Then
                 For j = 1 To 14
                     For i = 35 To 48
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -407,7 +404,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'East Renfrewshire 
-            ElseIf pAreaArray = ("East Renfrewshire") Then
+            ElseIf AreaName = ("East Renfrewshire") Then
                 For j = 1 To 14
                     For i = 231 To 243
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -417,7 +414,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Eilean Siar 
-            ElseIf pAreaArray = ("Eilean Siar") Then
+            ElseIf AreaName = ("Eilean Siar") Then
                 For j = 1 To 14
                     For i = 662 To 663
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -427,7 +424,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Falkirk 
-            ElseIf pAreaArray = ("Falkirk") Then
+            ElseIf AreaName = ("Falkirk") Then
                 For j = 1 To 14
                     For i = 370 To 390
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -437,7 +434,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Fife 
-            ElseIf pAreaArray = ("Fife") Then
+            ElseIf AreaName = ("Fife") Then
                 For j = 1 To 14
                     For i = 476 To 524
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -447,7 +444,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Highland 
-            ElseIf pAreaArray = ("Highland") Then
+            ElseIf AreaName = ("Highland") Then
                 For j = 1 To 14
                     For i = 664 To 705
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -457,7 +454,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Inverclyde 
-            ElseIf pAreaArray = ("Inverclyde") Then
+            ElseIf AreaName = ("Inverclyde") Then
                 For j = 1 To 14
                     For i = 428 To 442
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -467,7 +464,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Midlothian
-            ElseIf pAreaArray = ("Midlothian") Then
+            ElseIf AreaName = ("Midlothian") Then
                 For j = 1 To 14
                     For i = 49 To 59
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -477,7 +474,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Moray
-            ElseIf pAreaArray = ("Moray") Then
+            ElseIf AreaName = ("Moray") Then
                 For j = 1 To 14
                     For i = 634 To 645
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -487,7 +484,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'North Ayrshire
-            ElseIf pAreaArray = ("North Ayrshire") Then
+            ElseIf AreaName = ("North Ayrshire") Then
                 For j = 1 To 14
                     For i = 213 To 230
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -497,7 +494,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'North Lanarkshire 
-            ElseIf pAreaArray = ("North Lanarkshire") Then
+            ElseIf AreaName = ("North Lanarkshire") Then
                 For j = 1 To 14
                     For i = 322 To 369
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -507,7 +504,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Orkney Islands  
-            ElseIf pAreaArray = ("Orkney Islands") Then
+            ElseIf AreaName = ("Orkney Islands") Then
                 For j = 1 To 14
                     ' A single zone row makes up this area.
                     vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(706, j) / Round_Num_PD)
@@ -516,7 +513,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Perth And Kinross 
-            ElseIf pAreaArray = ("Perth & Kinross") Then
+            ElseIf AreaName = ("Perth & Kinross") Then
                 For j = 1 To 14
                     For i = 525 To 544
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -526,7 +523,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Renfrewshire 
-            ElseIf pAreaArray = ("Renfrewshire") Then
+            ElseIf AreaName = ("Renfrewshire") Then
                 For j = 1 To 14
                     For i = 404 To 427
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -539,7 +536,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Scottish Borders
-            ElseIf pAreaArray = ("Scottish Borders") Then
+            ElseIf AreaName = ("Scottish Borders") Then
                 For j = 1 To 14
                     For i = 21 To 34
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -550,7 +547,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Shettland Islands 
-            ElseIf pAreaArray = ("Shetland Islands") Then
+            ElseIf AreaName = ("Shetland Islands") Then
                 For j = 1 To 14
                     vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(707, j) / Round_Num_PD)
                     dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(707, j) / Round_Num_PD)
@@ -558,7 +555,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'South Ayrshire 
-            ElseIf pAreaArray = ("South Ayrshire") Then
+            ElseIf AreaName = ("South Ayrshire") Then
                 For j = 1 To 14
                     For i = 199 To 212
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -571,7 +568,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'South Lanarkshire
-            ElseIf pAreaArray = ("South Lanarkshire") Then
+            ElseIf AreaName = ("South Lanarkshire") Then
                 For j = 1 To 14
                     For i = 142 To 181
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -581,7 +578,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Stirling 
-            ElseIf pAreaArray = ("Stirling") Then
+            ElseIf AreaName = ("Stirling") Then
                 For j = 1 To 14
                     For i = 457 To 468
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -591,7 +588,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'West Dunbartonshire
-            ElseIf pAreaArray = ("West Dunbartonshire") Then
+            ElseIf AreaName = ("West Dunbartonshire") Then
                 For j = 1 To 14
                     For i = 443 To 456
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -601,7 +598,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'West Lothian
-            ElseIf pAreaArray = ("West Lothian") Then
+            ElseIf AreaName = ("West Lothian") Then
                 For j = 1 To 14
                     For i = 118 To 141
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -612,7 +609,7 @@ Partial Public Class STEP_V1
 
                 'Pan Areas:
                 'City Of Aberdeen And Shire
-            ElseIf pAreaArray = ("Aberdeen City & Shire") Then
+            ElseIf AreaName = ("Aberdeen City & Shire") Then
                 For j = 1 To 14
                     For i = 579 To 633
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -624,7 +621,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Glasgow And Clyde Valley
-            ElseIf pAreaArray = ("Glasgow & Clyde Valley") Then
+            ElseIf AreaName = ("Glasgow & Clyde Valley") Then
                 For j = 1 To 14
                     For i = 142 To 181
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -648,7 +645,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'SESPlan
-            ElseIf pAreaArray = ("SESplan") Then
+            ElseIf AreaName = ("SESplan") Then
                 For j = 1 To 14
                     For i = 21 To 141
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -678,7 +675,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'TAYPlan 
-            ElseIf pAreaArray = ("TAYplan") Then
+            ElseIf AreaName = ("TAYplan") Then
                 For j = 1 To 14
                     For i = 512 To 513
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -698,7 +695,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Northern Region
-            ElseIf pAreaArray = ("Northern Region") Then
+            ElseIf AreaName = ("Northern Region") Then
                 For j = 1 To 14
                     For i = 370 To 390
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -722,7 +719,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Southwest Region
-            ElseIf pAreaArray = ("Southwest Region") Then
+            ElseIf AreaName = ("Southwest Region") Then
                 For j = 1 To 14
                     For i = 0 To 20
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -742,7 +739,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'HITRANS
-            ElseIf pAreaArray = ("HITRANS") Then
+            ElseIf AreaName = ("HITRANS") Then
                 For j = 1 To 14
                     For i = 634 To 655
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -756,7 +753,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'NESTRANS
-            ElseIf pAreaArray = ("NESTRANS") Then
+            ElseIf AreaName = ("NESTRANS") Then
                 For j = 1 To 14
                     For i = 578 To 633
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -768,7 +765,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'SESTRAN
-            ElseIf pAreaArray = ("SESTRAN") Then
+            ElseIf AreaName = ("SESTRAN") Then
                 For j = 1 To 14
                     For i = 21 To 141
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -788,7 +785,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'SPT
-            ElseIf pAreaArray = ("SPT") Then
+            ElseIf AreaName = ("SPT") Then
                 For j = 1 To 14
                     For i = 142 To 369
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -810,7 +807,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'Swestrans
-            ElseIf pAreaArray = ("Swestrans") Then
+            ElseIf AreaName = ("Swestrans") Then
                 For j = 1 To 14
                     For i = 0 To 20
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -820,7 +817,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'TACTRAN
-            ElseIf pAreaArray = ("TACTRAN") Then
+            ElseIf AreaName = ("TACTRAN") Then
                 For j = 1 To 14
                     For i = 457 To 468
                         vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
@@ -834,7 +831,7 @@ Partial Public Class STEP_V1
                 intvals = intvals + 1
 
                 'ZetTrans
-            ElseIf pAreaArray = ("ZetTrans") Then
+            ElseIf AreaName = ("ZetTrans") Then
                 For j = 1 To 14
                     vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(707, j) / Round_Num_PD)
                     dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(707, j) / Round_Num_PD)
