@@ -245,10 +245,10 @@ Partial Public Class STEP_V1
 
         Dim somearray(100) As String
         Dim vals(750, 14), dvals(750, 14) As Double
-        Dim intvals As Integer = 0
+        Dim whichrow As Integer = 0
         Dim AreaName As String
 
-        ' Builds one output row per entry of AreaArray, in the same order. intvals only advances
+        ' Builds one output row per entry of AreaArray, in the same order. whichrow only advances
         ' when an entry matches a branch. So vals stays aligned with AreaArray, and with the
         ' labels written later at the same index, only if every entry is recognised. Names are
         ' compared as whole strings, so spelling and spacing must match exactly.
@@ -269,11 +269,11 @@ Partial Public Class STEP_V1
                         ' rounded sum. CInt rounds halves to the even integer: with Round_Num_PD =
                         ' 10, 125 becomes 120 and 135 becomes 140. Round_Num_PD must be nonzero,
                         ' and the quotient must fit in an Integer, or CInt throws.
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
                 'Aberdeenshire
             ElseIf AreaName = ("Aberdeenshire") Then
                 For j = 1 To 14
@@ -281,562 +281,562 @@ Partial Public Class STEP_V1
                     ' keeps the same row order for every dataset. Every bound must stay within 0
                     ' to 711.
                     For i = 578 To 607
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Angus
             ElseIf AreaName = ("Angus") Then
                 For j = 1 To 14
                     For i = 564 To 577
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
                 'Argyll And Bute
             ElseIf AreaName = ("Argyll & Bute") Then
                 For j = 1 To 14
                     For i = 646 To 661
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'City Of Aberdeen
             ElseIf AreaName = ("City Of Aberdeen") Then
                 For j = 1 To 14
                     For i = 608 To 633
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     ' Row 711 lies outside the 608 to 633 block but is counted in this area.
                     ' Single extra rows like this must be kept when a range is changed.
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(711, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(711, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(711, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(711, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'City Of Dundee
             ElseIf AreaName = ("City Of Dundee") Then
                 For j = 1 To 14
                     For i = 545 To 563
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'City Of Edinburgh
             ElseIf AreaName = ("City Of Edinburgh") Then
                 For j = 1 To 14
                     For i = 60 To 117
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     ' Row 708 is counted here on top of the contiguous block.
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(708, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(708, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(708, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(708, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'City Of Glasgow
             ElseIf AreaName = ("City Of Glasgow") Then
                 For j = 1 To 14
                     For i = 244 To 321
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Clackmannan
             ElseIf AreaName = ("Clackmannan") Then
                 For j = 1 To 14
                     For i = 469 To 475
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Dumfries And Galloway
             ElseIf AreaName = ("Dumfries & Galloway") Then
                 For j = 1 To 14
                     For i = 0 To 20
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'East Ayrshire
             ElseIf AreaName = ("East Ayrshire") Then
                 For j = 1 To 14
                     For i = 182 To 198
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'East Dunbartonshire 
             ElseIf AreaName = ("East Dunbartonshire") Then
                 For j = 1 To 14
                     For i = 391 To 403
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'East Lothian 
             ElseIf AreaName = ("East Lothian") Then
                 For j = 1 To 14
                     For i = 35 To 48
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'East Renfrewshire 
             ElseIf AreaName = ("East Renfrewshire") Then
                 For j = 1 To 14
                     For i = 231 To 243
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Eilean Siar 
             ElseIf AreaName = ("Eilean Siar") Then
                 For j = 1 To 14
                     For i = 662 To 663
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Falkirk 
             ElseIf AreaName = ("Falkirk") Then
                 For j = 1 To 14
                     For i = 370 To 390
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Fife 
             ElseIf AreaName = ("Fife") Then
                 For j = 1 To 14
                     For i = 476 To 524
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Highland 
             ElseIf AreaName = ("Highland") Then
                 For j = 1 To 14
                     For i = 664 To 705
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Inverclyde 
             ElseIf AreaName = ("Inverclyde") Then
                 For j = 1 To 14
                     For i = 428 To 442
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Midlothian
             ElseIf AreaName = ("Midlothian") Then
                 For j = 1 To 14
                     For i = 49 To 59
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Moray
             ElseIf AreaName = ("Moray") Then
                 For j = 1 To 14
                     For i = 634 To 645
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'North Ayrshire
             ElseIf AreaName = ("North Ayrshire") Then
                 For j = 1 To 14
                     For i = 213 To 230
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'North Lanarkshire 
             ElseIf AreaName = ("North Lanarkshire") Then
                 For j = 1 To 14
                     For i = 322 To 369
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Orkney Islands  
             ElseIf AreaName = ("Orkney Islands") Then
                 For j = 1 To 14
                     ' A single zone row makes up this area.
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(706, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(706, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(706, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(706, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Perth And Kinross 
             ElseIf AreaName = ("Perth & Kinross") Then
                 For j = 1 To 14
                     For i = 525 To 544
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Renfrewshire 
             ElseIf AreaName = ("Renfrewshire") Then
                 For j = 1 To 14
                     For i = 404 To 427
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     ' Row 710 is counted here on top of the contiguous block.
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(710, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(710, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(710, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(710, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Scottish Borders
             ElseIf AreaName = ("Scottish Borders") Then
                 For j = 1 To 14
                     For i = 21 To 34
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
 
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Shettland Islands 
             ElseIf AreaName = ("Shetland Islands") Then
                 For j = 1 To 14
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(707, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(707, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(707, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(707, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'South Ayrshire 
             ElseIf AreaName = ("South Ayrshire") Then
                 For j = 1 To 14
                     For i = 199 To 212
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     ' Row 709 is counted here on top of the contiguous block.
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(709, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(709, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(709, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(709, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'South Lanarkshire
             ElseIf AreaName = ("South Lanarkshire") Then
                 For j = 1 To 14
                     For i = 142 To 181
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Stirling 
             ElseIf AreaName = ("Stirling") Then
                 For j = 1 To 14
                     For i = 457 To 468
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'West Dunbartonshire
             ElseIf AreaName = ("West Dunbartonshire") Then
                 For j = 1 To 14
                     For i = 443 To 456
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'West Lothian
             ElseIf AreaName = ("West Lothian") Then
                 For j = 1 To 14
                     For i = 118 To 141
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Pan Areas:
                 'City Of Aberdeen And Shire
             ElseIf AreaName = ("Aberdeen City & Shire") Then
                 For j = 1 To 14
                     For i = 579 To 633
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(711, j) / Round_Num_PD)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(711, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(711, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(711, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Glasgow And Clyde Valley
             ElseIf AreaName = ("Glasgow & Clyde Valley") Then
                 For j = 1 To 14
                     For i = 142 To 181
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 231 To 369
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 391 To 445
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 447 To 456
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(710, j) / Round_Num_PD)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(710, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(710, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(710, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'SESPlan
             ElseIf AreaName = ("SESplan") Then
                 For j = 1 To 14
                     For i = 21 To 141
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 476 To 496
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 498 To 504
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 506 To 511
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 514 To 515
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(517, j) / Round_Num_PD)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(517, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(708, j) / Round_Num_PD)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(708, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(517, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(517, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(708, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(708, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'TAYPlan 
             ElseIf AreaName = ("TAYplan") Then
                 For j = 1 To 14
                     For i = 512 To 513
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 518 To 577
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(497, j) / Round_Num_PD) '(497-519)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(497, j) / Round_Num_PD) '(497-519)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(505, j) / Round_Num_PD) '(497-519)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(505, j) / Round_Num_PD) '(497-519)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(516, j) / Round_Num_PD) '(497-519)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(516, j) / Round_Num_PD) '(497-519)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(497, j) / Round_Num_PD) '(497-519)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(497, j) / Round_Num_PD) '(497-519)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(505, j) / Round_Num_PD) '(497-519)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(505, j) / Round_Num_PD) '(497-519)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(516, j) / Round_Num_PD) '(497-519)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(516, j) / Round_Num_PD) '(497-519)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Northern Region
             ElseIf AreaName = ("Northern Region") Then
                 For j = 1 To 14
                     For i = 370 To 390
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 457 To 475
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 634 To 707
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(213, j) / Round_Num_PD) '(213-230)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(213, j) / Round_Num_PD) '(213-230)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(446, j) / Round_Num_PD) '(446-456)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(446, j) / Round_Num_PD) '(446-456)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(578, j) / Round_Num_PD) '(578-633)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(578, j) / Round_Num_PD) '(578-633)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(213, j) / Round_Num_PD) '(213-230)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(213, j) / Round_Num_PD) '(213-230)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(446, j) / Round_Num_PD) '(446-456)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(446, j) / Round_Num_PD) '(446-456)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(578, j) / Round_Num_PD) '(578-633)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(578, j) / Round_Num_PD) '(578-633)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Southwest Region
             ElseIf AreaName = ("Southwest Region") Then
                 For j = 1 To 14
                     For i = 0 To 20
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 182 To 212
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 214 To 230
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(709, j) / Round_Num_PD)
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(709, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(709, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(709, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'HITRANS
             ElseIf AreaName = ("HITRANS") Then
                 For j = 1 To 14
                     For i = 634 To 655
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 662 To 706
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'NESTRANS
             ElseIf AreaName = ("NESTRANS") Then
                 For j = 1 To 14
                     For i = 578 To 633
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(711, j) / Round_Num_PD) '(711-711)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(711, j) / Round_Num_PD) '(711-711)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(711, j) / Round_Num_PD) '(711-711)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(711, j) / Round_Num_PD) '(711-711)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'SESTRAN
             ElseIf AreaName = ("SESTRAN") Then
                 For j = 1 To 14
                     For i = 21 To 141
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 370 To 390
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 469 To 524
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(708, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(708, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(708, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(708, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'SPT
             ElseIf AreaName = ("SPT") Then
                 For j = 1 To 14
                     For i = 142 To 369
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 391 To 456
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 656 To 661
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 709 To 710
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'Swestrans
             ElseIf AreaName = ("Swestrans") Then
                 For j = 1 To 14
                     For i = 0 To 20
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'TACTRAN
             ElseIf AreaName = ("TACTRAN") Then
                 For j = 1 To 14
                     For i = 457 To 468
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                     For i = 525 To 577
-                        vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                        dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                        vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                        dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
                 'ZetTrans
             ElseIf AreaName = ("ZetTrans") Then
                 For j = 1 To 14
-                    vals(intvals, j - 1) = vals(intvals, j - 1) + Round_Num_PD * CInt(Matrix(707, j) / Round_Num_PD)
-                    dvals(intvals, j - 1) = dvals(intvals, j - 1) + Round_Num_PD * CInt(dMatrix(707, j) / Round_Num_PD)
+                    vals(whichrow, j - 1) = vals(whichrow, j - 1) + Round_Num_PD * CInt(Matrix(707, j) / Round_Num_PD)
+                    dvals(whichrow, j - 1) = dvals(whichrow, j - 1) + Round_Num_PD * CInt(dMatrix(707, j) / Round_Num_PD)
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
 
             ElseIf (IsNumeric(somearray(0))) AndAlso CInt(somearray(0)) > 0 Then 'Puts data into the first few numeric array for up to 100 boundaries.
                 Dim ValKey As Integer
@@ -846,12 +846,12 @@ Partial Public Class STEP_V1
                     ' The scan over all rows picks out only the one matching row.
                     For i = 0 To 711
                         If ValKey - 1 = i Then
-                            vals(intvals, j - 1) = Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
-                            dvals(intvals, j - 1) = Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
+                            vals(whichrow, j - 1) = Round_Num_PD * CInt(Matrix(i, j) / Round_Num_PD)
+                            dvals(whichrow, j - 1) = Round_Num_PD * CInt(dMatrix(i, j) / Round_Num_PD)
                         End If
                     Next
                 Next
-                intvals = intvals + 1
+                whichrow = whichrow + 1
             End If
         Next count3
 
