@@ -209,8 +209,8 @@ Partial Class STEP_V1
     Private Sub TabControl1_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles TabControl1.DrawItem
         'When the graphics are not shared frame by frame - i.e. the tab pages have changed, the borders are
         Dim g As Graphics = e.Graphics
-        Dim coloredbrushforege As Brush
-        Dim coloredbrushbackege As Brush
+        Dim foreBrush As Brush
+        Dim backBrush As Brush
         Dim p As TabPage = TabControl1.TabPages(e.Index)
 
         ' The text rectangle is moved down 2 pixels and shortened by 2, so the caption sits lower
@@ -219,8 +219,7 @@ Partial Class STEP_V1
         Dim tabctrl2 As TabControl = sender
         Dim r2 As Rectangle = tabctrl2.Bounds
         ' getting the correct values of index and width for the selected index to find out where to place the page which is not filled in tabcontrol
-        Dim rtngoffset As Rectangle = New Rectangle
-        rtngoffset = tabctrl2.GetTabRect(0)
+        Dim rtngoffset As Rectangle = tabctrl2.GetTabRect(0)
         Dim rtnxcoor1 As Integer = rtngoffset.X
         Dim rtnycoor1 As Integer = rtngoffset.Y
         Dim ry As Integer = 0 ' To retain all the strips left of the selected one - index of selected tab
@@ -243,11 +242,11 @@ Partial Class STEP_V1
         strf1.Alignment = StringAlignment.Center ' depending on length of the tabs alignment may have to be changed
         'Alingment of headers as they change width and have to be aligned according to string format even if they are centred
         Dim s As String = p.Text 'String to hold the headers of the pages
-        coloredbrushbackege = New SolidBrush(Color.FromArgb(33, 33, 146)) ' This part is important....All the rectangles in TabControl getting coloured
-        g.FillRectangle(coloredbrushbackege, e.Bounds) ' Filling all rectangles with a particular colour as we are going to put the headers and text in a particular following loop
-        coloredbrushforege = New SolidBrush(Color.White) ' These brushes are meant for interior of the texts and can be changed accordingly..when I write in the tab headers and text.
-        g.DrawString(s, TabControl1.Font, coloredbrushforege, tbrect1, strf1)
-        coloredbrushforege.Dispose()
+        backBrush = New SolidBrush(Color.FromArgb(33, 33, 146)) ' This part is important....All the rectangles in TabControl getting coloured
+        g.FillRectangle(backBrush, e.Bounds) ' Filling all rectangles with a particular colour as we are going to put the headers and text in a particular following loop
+        foreBrush = New SolidBrush(Color.White) ' These brushes are meant for interior of the texts and can be changed accordingly..when I write in the tab headers and text.
+        g.DrawString(s, TabControl1.Font, foreBrush, tbrect1, strf1)
+        foreBrush.Dispose()
         strf1.Dispose()
         Dim tbrec3 As Rectangle
         tbrec3 = TabControl1.GetTabRect(TabControl1.TabPages.Count - 1)
@@ -255,10 +254,10 @@ Partial Class STEP_V1
         ' Starts 5 pixels above the last tab and is 5 pixels taller, so the fill also covers the
         ' band above the tab row.
         dimm = New RectangleF(tbrec3.X + tbrec3.Width, tbrec3.Y - 5, TabControl1.Width - (tbrec3.X + tbrec3.Width), tbrec3.Height + 5) ' filling area after the last rectangle has been drawn from the end of the Tab
-        coloredbrushbackege.Dispose()
-        coloredbrushbackege = New SolidBrush(Color.FromArgb(33, 33, 146)) 'SystemBrushes.AppWorkspace
-        e.Graphics.FillRectangle(coloredbrushbackege, dimm)
-        coloredbrushbackege.Dispose()
+        backBrush.Dispose()
+        backBrush = New SolidBrush(Color.FromArgb(33, 33, 146)) 'SystemBrushes.AppWorkspace
+        e.Graphics.FillRectangle(backBrush, dimm)
+        backBrush.Dispose()
     End Sub
     Private Sub RichTextBox101_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox101.MouseUp
         ' Used to reset selection in the text box so that the images are not highlighted. 
