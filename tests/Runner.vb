@@ -9,7 +9,7 @@ Module Runner
     <STAThread>
     Function Main(args As String()) As Integer
         Dim watcher As New Timer With {.Interval = 100}
-        AddHandler watcher.Tick, AddressOf CloseMessageBoxes
+        AddHandler watcher.Tick, AddressOf AnswerDialogs
         watcher.Start()
         Dim passed, failed As Integer
         For Each t In GetType(Runner).Assembly.GetTypes().Where(Function(x) x.Name.EndsWith("Tests"))
@@ -42,7 +42,7 @@ Module Runner
 
     ' A message box or file dialog pumps messages while it waits, so this timer reads the box's
     ' text and closes it, and answers a file dialog with Answer.
-    Private Sub CloseMessageBoxes(sender As Object, e As EventArgs)
+    Private Sub AnswerDialogs(sender As Object, e As EventArgs)
         Const Hidden = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             Dim field = f.GetType().GetField("msgbox_text", Hidden)

@@ -53,10 +53,10 @@ Public Class Sheets
     Implements IEnumerable
     Friend ReadOnly List As New List(Of Worksheet)
     Friend Active As Worksheet
-    Private Named As Integer = 3
+    Private LastSheetNumber As Integer = 3
 
     Public Sub New()
-        For i = 1 To Named
+        For i = 1 To LastSheetNumber
             List.Add(New Worksheet(Me, "Sheet" & i))
         Next
         Active = List(0)
@@ -64,8 +64,8 @@ Public Class Sheets
 
     ' As in Excel, the new sheet goes before the active one and becomes active: Sheet4, Sheet5, ...
     Public Function Add() As Worksheet
-        Named += 1
-        Dim s As New Worksheet(Me, "Sheet" & Named)
+        LastSheetNumber += 1
+        Dim s As New Worksheet(Me, "Sheet" & LastSheetNumber)
         List.Insert(List.IndexOf(Active), s)
         Active = s
         Return s
