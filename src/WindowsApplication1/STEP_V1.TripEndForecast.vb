@@ -720,9 +720,7 @@ Partial Public Class STEP_V1
             For y = 0 To 255
 
                 If y < 4 Then Tripends(x, y) = splitdata(1, x, y)
-                If y >= 4 And y < 18 Then
-                    Tripends(x, y) = px2array(x, (y - 3))
-                End If
+                If y >= 4 And y < 18 Then Tripends(x, y) = px2array(x, (y - 3))
                 If y >= 18 And y < 32 Then Tripends(x, y) = dx2array(x, (y - 17))
                 If y >= 32 And y < 46 Then Tripends(x, y) = epx2array(x, (y - 31))
                 If y >= 46 And y < 60 Then Tripends(x, y) = mfsfcarray(x, (y - 45))
